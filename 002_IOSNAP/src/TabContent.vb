@@ -442,7 +442,7 @@ End Class
                         ' Codes 1, 2 and 3 select the general, coefficient and rounded formats.
                         ' Any other code, or a failed lookup such as a table shorter than the
                         ' column list, falls back to general.
-                        Select Case dispdat.DataFormatTable.Comp(i)
+                        Select Case dispdat.DataFormatTable(i)
                             Case 1
                                 col.DefaultCellStyle.Format = view_options.getGeneralFormat
                             Case 2

@@ -38,6 +38,13 @@ namespace Matrix_Lib
                 in_Vect[Row] = value;
             }
         }
+        /// <summary>
+        /// The internal array itself, so Comp(i) reads and writes element i.
+        /// </summary>
+        public double[] Comp
+        {
+            get { return in_Vect; }
+        }
         public Vector Clone()
         {
             return new Vector(in_Vect);
