@@ -20,6 +20,8 @@ Public Module Demo
     ''' The main window the other forms reach through frmMain, with the demo data open.
     ''' </summary>
     Public Function MainWindow() As frmMain
+        ' TabContent loads background.jpg from the working folder, as the program does.
+        Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
         Dim f As frmMain = IOSNAP.My.MyProject.Forms.frmMain
         Call New GenDataStatus().Initiate()
         Assert.True(f.OpenFile(Path))
