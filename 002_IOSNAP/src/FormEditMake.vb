@@ -447,6 +447,13 @@ Public Class FormEditMake
 
     Private Sub ProceedButton_Click(sender As Object, e As EventArgs) Handles ProceedButton.Click
         Dim idx As Integer = headersListBox.SelectedIndex
+        ' The last grid row is the imports row: it goes back into Import, not into Make.
+        If idx = bdat.NTables.Make.NoRows Then
+            For j As Integer = 0 To dgvnn.Columns.Count - 1
+                bdat.Import(0, j) = dgvnn.Rows(idx).Cells(j).Value
+            Next
+            Exit Sub
+        End If
 
         Dim ec As New Matrix(bdat.NTables.Make.NoRows, bdat.NTables.Make.NoCols)
         Dim ect As Double = 0
@@ -464,12 +471,11 @@ Public Class FormEditMake
 
         ' f is the edited row total over the original row total. For example, an industry whose
         ' row went from 100.00 to 120.00 gives f = 1.2, so its use column, value-added column and
-        ' three employment figures are all multiplied by 1.2. If the original row sums to zero,
+        ' both employment figures (jobs and FTE) are multiplied by 1.2. If the original row sums to zero,
         ' Double division gives NaN or Infinity, and that value is written into those figures.
         f = nc / oc
 
-        ' Only the make rows go into the new make matrix. The last grid row, the imports row, is
-        ' never copied back.
+        ' Only the make rows go into the new make matrix; the imports row was handled above.
         For p As Integer = 0 To bdat.NTables.Make.NoRows - 1
             For q As Integer = 0 To bdat.NTables.Make.NoCols - 1
                 ec(p, q) = dgvnn.Rows(p).Cells(q).Value
@@ -490,7 +496,6 @@ Public Class FormEditMake
         bdat.NTables.SetUse(bdat.Use)
         bdat.NTables.SetMake(ec)
 
-        bdat.NTables.Employment(idx) = f * bdat.NTables.Employment(CInt(idx))
         bdat.NTables.Employment_JOBS(idx) = f * bdat.NTables.Employment_JOBS(CInt(idx))
         bdat.NTables.Employment_FTE(idx) = f * bdat.NTables.Employment_FTE(CInt(idx))
 

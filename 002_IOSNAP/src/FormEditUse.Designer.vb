@@ -76,6 +76,7 @@ Partial Class FormEditUse
         Me.dgvnn.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.dgvnn.AllowUserToAddRows = False
         Me.dgvnn.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.DisplayedCells
         Me.dgvnn.BackgroundColor = System.Drawing.SystemColors.Control
         Me.dgvnn.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
@@ -156,6 +157,7 @@ Partial Class FormEditUse
         '
         Me.summarydgvnn.AccessibleRole = System.Windows.Forms.AccessibleRole.None
         Me.summarydgvnn.AllowUserToDeleteRows = False
+        Me.summarydgvnn.AllowUserToAddRows = False
         Me.summarydgvnn.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.DisplayedCells
         Me.summarydgvnn.AutoSizeRowsMode = System.Windows.Forms.DataGridViewAutoSizeRowsMode.DisplayedCellsExceptHeaders
         Me.summarydgvnn.BackgroundColor = System.Drawing.SystemColors.Control

@@ -569,8 +569,7 @@ Public Class FormEditUse
 
 
             ''transfer Employment
-            If cj < bdat.NTables.VA.NoRows - 2 Then
-                bdat.NTables.Employment(cj) = delta * bdat.NTables.Employment(cj)
+            If cj < bdat.NTables.VA.NoCols Then
                 bdat.NTables.Employment_JOBS(cj) = delta * bdat.NTables.Employment_JOBS(cj)
                 bdat.NTables.Employment_FTE(cj) = delta * bdat.NTables.Employment_FTE(cj)
             End If

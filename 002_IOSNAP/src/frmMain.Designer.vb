@@ -9,7 +9,7 @@ Partial Class frmMain
         Me.MenuStrip1 = New MenuStrip
         Me.ToolStrip1 = New ToolStrip
         Me.TabControl1 = New TabControl With {.Dock = DockStyle.Fill}
-        Me.txtSummary = New TextBox With {.Dock = DockStyle.Right, .Multiline = True, .ReadOnly = True, .Width = 380, .Font = New Font("Courier New", 8.25!)}
+        Me.txtSummary = New TextBox With {.Dock = DockStyle.Right, .Multiline = True, .ReadOnly = True, .WordWrap = False, .Width = 420, .Font = New Font("Courier New", 8.25!)}
         Me.YearSelect_CBoxTS = New ToolStripComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .ToolTipText = "Year"}
         Me.tsIncreaseDecimal = New ToolStripButton("", My.Resources.Increase_Decimal) With {.ToolTipText = "Increase Decimal"}
         Me.tsDecreaseDecimal = New ToolStripButton("", My.Resources.Decrease_Decimal) With {.ToolTipText = "Decrease Decimal"}
