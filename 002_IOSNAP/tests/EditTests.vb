@@ -83,15 +83,7 @@ Public Class EditTests
         Assert.False(f.isChangeApproved)
         ' Balanced again (GOS takes the 50): the confirmation box is answered Yes.
         f.dgvnn(2, 1).Value = (CDbl(f.dgvnn(2, 1).Value) + 50).ToString("f2")
-        Dim t As New Timer With {.Interval = 300}
-        AddHandler t.Tick, Sub()
-                               For Each o As Form In Application.OpenForms.Cast(Of Form).ToList
-                                   If o IsNot f Then o.DialogResult = DialogResult.Yes
-                               Next
-                           End Sub
-        t.Start()
-        f.Button2.PerformClick()
-        t.Stop()
+        Demo.WhileModal(Sub(box) box.DialogResult = DialogResult.Yes, Sub() f.Button2.PerformClick())
         Assert.True(f.isChangeApproved)
         Assert.Equal(gdp, b.RegStateData.GetState("TX").GDP_base(1))
         b.RegStateData.replaceState("TX", f.newStatData)
