@@ -79,6 +79,9 @@ Public Class FormEditCrosshauling
     End Sub
 
     Private Sub dgv3_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles dgv3.CellValueChanged
+        ' Only column 0 is edited; the write to column 1 below raises this event again, and its
+        ' text need not parse back to the very same double, so that event is not handled.
+        If e.ColumnIndex <> 0 Then Exit Sub
         Dim dc As DataGridViewCell = CType(sender, DataGridView)(e.ColumnIndex, e.RowIndex)
         Dim dc2 As DataGridViewCell = (CType(sender, DataGridView))(1, e.RowIndex)
 
@@ -106,10 +109,14 @@ Public Class FormEditCrosshauling
         Else
             If dc.Value = pre Then Exit Sub
             ' Column 1 is rescaled by the same factor as column 0. For example, 0.5 changed to
-            ' 0.25 turns 40 into 20.
-            data.BaseTable(i, 1) = (dc.Value / pre) * data.BaseTable(i, 1)
-            ' The table is updated before column 1 is written, so the nested event for column 1
-            ' finds no change and exits without rescaling again.
+            ' 0.25 turns 40 into 20. From a ratio of 0 there is no factor: column 1 is then the
+            ' ratio times the amount in column 2, the amount the ratio applies to.
+            If pre = 0 Then
+                data.BaseTable(i, 1) = dc.Value * data.BaseTable(i, 2)
+            Else
+                data.BaseTable(i, 1) = (dc.Value / pre) * data.BaseTable(i, 1)
+            End If
+            ' The nested event for column 1 exits at once, so this does not rescale again.
             Double.TryParse(data.BaseTable(i, 1), dc2.Value)
         End If
 

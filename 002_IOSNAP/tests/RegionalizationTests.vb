@@ -1,0 +1,118 @@
+Public Class RegionalizationTests
+    ''' <summary>
+    ''' Opens frmRegMethod on the main window's data, as the Regionalize menu does, and lets
+    ''' choose act pick the region before OK.
+    ''' </summary>
+    Private Shared Function Choose(ByVal f As frmMain, ByVal pick As Action(Of frmRegMethod), Optional ByVal answer As Action(Of Form) = Nothing) As frmRegMethod
+        Dim r As New frmRegMethod
+        r.bdat = f.bdat
+        r.worksum = f.bdat.worksum
+        r.Show()
+        pick(r)
+        Demo.WhileModal(If(answer, Sub(box) box.Close()), Sub() r.cmdOk.PerformClick())
+        Assert.Equal(DialogResult.OK, r.DialogResult)
+        Return r
+    End Function
+
+    <Fact>
+    Public Sub OneStateScalesOutputByItsValueAddedShares()
+        Dim f As frmMain = Demo.MainWindow()
+        Dim nat = f.bdat.NTables.Make.RowSum, va = Matrix.ColSum(f.bdat.NTables.VA)
+        Dim tx = f.bdat.RegStateData.GetState("TX")
+        Choose(f, Sub(r) r.RegionComboBox.SelectedItem = "Texas")
+        f.EditCrosshauling = False
+        f.ApplyRegion()
+        Dim b = f.bdat, gdp = tx.getGDP
+        For i As Integer = 0 To nat.Count - 1
+            Assert.Equal(nat(i) * gdp(i) / va(i), b.Regionalizer(i), 6)
+            Assert.Equal(nat(i) * gdp(i) / va(i), b.NTables.Make.RowSum()(i), 6)
+        Next
+        Assert.All(b.SupplyPercent.toArray, Sub(p) Assert.InRange(p, 0.0, 1.0))
+        Assert.Equal("Texas", b.worksum.regby)
+        Assert.Contains("Regionalized by" & vbTab & vbTab & vbTab & vbTab & "Texas", f.txtSummary.Text)
+        Assert.Contains("Regional Supply Percentages", f.TabControl1.TabPages.Cast(Of TabPage).Select(Function(t) t.Text))
+        Assert.Equal(tx.PersonalIncome, f.MePersonalIncomeM(f.YearSelect_CBoxTS.SelectedIndex))
+    End Sub
+
+    <Fact>
+    Public Sub TwoStatesMakeTheirSum()
+        Dim f As frmMain = Demo.MainWindow()
+        Dim ca = f.bdat.RegStateData.GetState("CA").getGDP, tx = f.bdat.RegStateData.GetState("TX").getGDP
+        Choose(f, Sub(r) r.RegionComboBox.SelectedItem = "Multiple State/Region Selection",
+               Sub(box)
+                   Dim m As MultistateForm = box
+                   For k As Integer = 0 To m.clbStates.Items.Count - 1
+                       m.clbStates.SetItemChecked(k, {"California", "Texas"}.Contains(m.clbStates.Items(k)))
+                   Next
+                   m.cmdOK.PerformClick()
+               End Sub)
+        Assert.True(f.CA_cboxChecked And f.TX_cboxChecked And Not f.AL_cboxChecked)
+        Assert.Equal("CA, TX", f.bdat.worksum.regby)
+        Dim g = f.bdat.RegionSelected.getGDP
+        For i As Integer = 0 To g.Count - 1
+            Assert.Equal(ca(i) + tx(i), g(i), 6)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub UserDefinedRegionTakesTheEnteredValues()
+        Dim f As frmMain = Demo.MainWindow()
+        Choose(f, Sub(r)
+                      r.rbUserDefMain.Checked = True
+                      r.comboBoxStateSelection.SelectedItem = "Texas"
+                      r.rbUserDefined.Checked = True
+                      r.tboxRegionName.Text = "My region"
+                  End Sub,
+               Sub(box)
+                   Dim d As RegionalDataEntryForm = box
+                   For i As Integer = 0 To d.dgv.RowCount - 1
+                       d.dgv(0, i).Value = "10" : d.dgv(1, i).Value = "60" : d.dgv(2, i).Value = "30"
+                       d.dgv(3, i).Value = "10" : d.dgv(4, i).Value = "100"
+                   Next
+                   d.cmdOK.PerformClick()
+               End Sub)
+        Assert.Equal("My region", f.bdat.worksum.regby)
+        Assert.True(f.bdat.worksum.IsRegionalizationUserDefined)
+        Assert.All(f.bdat.RegionSelected.getGDP.toArray, Sub(v) Assert.Equal(100.0, v))
+        Assert.All(f.bdat.RegionSelected.getEC.toArray, Sub(v) Assert.Equal(60.0, v))
+    End Sub
+
+    <Fact>
+    Public Sub CrossHaulingLowersTheSupplyPercentage()
+        Dim f As frmMain = Demo.MainWindow()
+        Choose(f, Sub(r) r.RegionComboBox.SelectedItem = "Texas")
+        f.EditCrosshauling = False
+        f.ApplyRegion()
+        Dim before = f.bdat.SupplyPercent.Clone
+        f.EditCrosshauling = True
+        Demo.WhileModal(Sub(box)
+                            Dim x As FormEditCrosshauling = box
+                            x.dgv3(0, 1).Value = "0.9"
+                            Assert.Equal(0.9 * x.data.BaseTable(1, 2), x.data.BaseTable(1, 1), 6)
+                            x.OK_Button.PerformClick()
+                        End Sub, Sub() f.ApplyRegion())
+        f.EditCrosshauling = False
+        Assert.Equal(0.9, f.bdat.CrossHauling(1))
+        Assert.True(f.bdat.SupplyPercent(1) < before(1))
+        Assert.Equal(before(0), f.bdat.SupplyPercent(0))
+    End Sub
+
+    <Fact>
+    Public Sub RegionalizedDataSavesItsIncomesAndLoadsBack()
+        Dim f As frmMain = Demo.MainWindow()
+        Choose(f, Sub(r) r.RegionComboBox.SelectedItem = "Ohio")
+        f.EditCrosshauling = False
+        f.ApplyRegion()
+        Dim oh = f.bdat.RegStateData.GetState("OH")
+        Dim path = IO.Path.GetTempFileName
+        f.SaveFile(path)
+        Dim p As New String2Beadata
+        Dim b = p.String2B(IO.File.ReadAllText(path))
+        Assert.True(p.isSuccess)
+        Assert.Equal("Yes", b.worksum.dataregionalized)
+        Assert.Equal("Ohio", b.worksum.regby)
+        Assert.Equal(oh.PersonalIncome, b.PersonalIncome, 6)
+        Assert.Equal(oh.DisposableIncome, b.DisposableIncome, 6)
+        Assert.Equal(f.bdat.NTables.Make(2, 2), b.NTables.Make(2, 2), 6)
+    End Sub
+End Class
