@@ -236,8 +236,12 @@ Imports System.Math
                     Next
                     Dim endindex As Integer
                     endindex = getCommodityCount() - 1
-                    t(endindex - 1) = PCE_Table(endindex) + PCE_Table(endindex - 1) 'federal government plus state and local
-                    t(endindex) = PCE_Table(endindex + 2) + PCE_Table(endindex + 1)
+                    ' As in Import: the four government commodities fold into two pairs and the
+                    ' two carried commodities move down.
+                    t(endindex - 3) = PCE_Table(endindex - 2) + PCE_Table(endindex - 3)
+                    t(endindex - 2) = PCE_Table(endindex) + PCE_Table(endindex - 1)
+                    t(endindex - 1) = PCE_Table(endindex + 1)
+                    t(endindex) = PCE_Table(endindex + 2)
                 Case Else
                     t = PCE_Table
             End Select
