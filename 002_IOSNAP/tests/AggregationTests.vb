@@ -7,8 +7,8 @@ Public Class AggregationTests
         Dim f As New frmAgg
         f.BEADat = b
         f.Show()
-        Demo.WhileModal(Sub(box)
-                            For Each c As Control In Demo.AllControls(box)
+        Modal.WhileModal(Sub(box)
+                            For Each c As Control In Modal.AllControls(box)
                                 If TypeOf c Is TextBox Then c.Text = "Goods"
                             Next
                             box.DialogResult = DialogResult.OK
@@ -64,8 +64,8 @@ Public Class AggregationTests
         Dim f As New frmAgg
         f.BEADat = b
         f.Show()
-        Demo.WhileModal(Sub(box)
-                            For Each c As Control In Demo.AllControls(box)
+        Modal.WhileModal(Sub(box)
+                            For Each c As Control In Modal.AllControls(box)
                                 If TypeOf c Is TextBox Then c.Text = "Goods"
                             Next
                             box.DialogResult = DialogResult.OK
@@ -73,11 +73,11 @@ Public Class AggregationTests
         f.lbAggs.SelectedItem = "Goods"
         f.lbMaster.SelectedItem = "Services"
         f.cmdAddSect.PerformClick()
-        Demo.WhileModal(Sub(box) Demo.ChooseFile(box, path), Sub() f.cmdSave.PerformClick())
+        Modal.WhileModal(Sub(box) Modal.ChooseFile(box, path), Sub() f.cmdSave.PerformClick())
         Dim g As New frmAgg
         g.BEADat = Demo.Load()
         g.Show()
-        Demo.WhileModal(Sub(box) Demo.ChooseFile(box, path), Sub() g.Button1.PerformClick())
+        Modal.WhileModal(Sub(box) Modal.ChooseFile(box, path), Sub() g.Button1.PerformClick())
         Assert.Equal({"Goods"}, g.lbAggs.Items.Cast(Of String))
         g.lbAggs.SelectedItem = "Goods"
         Assert.Equal({"Services"}, g.lbSectInAgg.Items.Cast(Of String))

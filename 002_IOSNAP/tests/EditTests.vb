@@ -83,7 +83,7 @@ Public Class EditTests
         Assert.False(f.isChangeApproved)
         ' Balanced again (GOS takes the 50): the confirmation box is answered Yes.
         f.dgvnn(2, 1).Value = (CDbl(f.dgvnn(2, 1).Value) + 50).ToString("f2")
-        Demo.WhileModal(Sub(box) box.DialogResult = DialogResult.Yes, Sub() f.Button2.PerformClick())
+        Modal.WhileModal(Sub(box) box.DialogResult = DialogResult.Yes, Sub() f.Button2.PerformClick())
         Assert.True(f.isChangeApproved)
         Assert.Equal(gdp, b.RegStateData.GetState("TX").GDP_base(1))
         b.RegStateData.replaceState("TX", f.newStatData)

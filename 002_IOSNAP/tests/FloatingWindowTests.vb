@@ -33,7 +33,7 @@ Public Class FloatingWindowTests
         Dim t As TabContent = fw.TabControl1.SelectedTab
         Assert.Equal("Make Table", t.Text)
         Dim path = IO.Path.Combine(IO.Path.GetTempPath, "export" & Now.Ticks & ".xlsx")
-        Demo.WhileModal(Sub(box) Demo.ChooseFile(box, path), Sub() fw.ToolStripButton3.PerformClick())
+        Modal.WhileModal(Sub(box) Modal.ChooseFile(box, path), Sub() fw.ToolStripButton3.PerformClick())
         Using pk As New ExcelPackage(New IO.FileInfo(path))
             Dim ws = pk.Workbook.Worksheets("Make Table")
             Assert.Equal(t.dgvnn.Columns(0).HeaderText, ws.Cells(1, 2).Value)

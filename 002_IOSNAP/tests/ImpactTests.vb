@@ -51,7 +51,7 @@ Public Class ImpactTests
             Dim fi As New FormImpacts
             fi.Show()
             DirectCast(fi.Controls.Find(nm, True)(0), RadioButton).Checked = True
-            Demo.WhileModal(Sub(box)
+            Modal.WhileModal(Sub(box)
                                 Dim d As dialogImpactEntryForm = box
                                 d.dgv3(0, 1).Value = "100"
                                 d.OK_Button.PerformClick()

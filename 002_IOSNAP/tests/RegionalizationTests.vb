@@ -9,7 +9,7 @@ Public Class RegionalizationTests
         r.worksum = f.bdat.worksum
         r.Show()
         pick(r)
-        Demo.WhileModal(If(answer, Sub(box) box.Close()), Sub() r.cmdOk.PerformClick())
+        Modal.WhileModal(If(answer, Sub(box) box.Close()), Sub() r.cmdOk.PerformClick())
         Assert.Equal(DialogResult.OK, r.DialogResult)
         Return r
     End Function
@@ -85,7 +85,7 @@ Public Class RegionalizationTests
         f.ApplyRegion()
         Dim before = f.bdat.SupplyPercent.Clone
         f.EditCrosshauling = True
-        Demo.WhileModal(Sub(box)
+        Modal.WhileModal(Sub(box)
                             Dim x As FormEditCrosshauling = box
                             x.dgv3(0, 1).Value = "0.9"
                             Assert.Equal(0.9 * x.data.BaseTable(1, 2), x.data.BaseTable(1, 1), 6)
