@@ -26,4 +26,13 @@ Public Class MainWindowTests
         Assert.Equal(f.bdat.FinDem(2, 3), b.FinDem(2, 3))
         Assert.Equal(f.bdat.RegStateData.GetState("WY").getGDP.toArray, b.RegStateData.GetState("WY").getGDP.toArray)
     End Sub
+
+    <Fact>
+    Public Sub TheFormsNoJobOpensStillOpenWithTheirResources()
+        For Each f As Form In {New frmReg, New UserDefinedRegionForm, New DialogProgress, New frmGetYear}
+            f.Show()
+            Assert.NotNull(f.Icon)
+            f.Close()
+        Next
+    End Sub
 End Class
