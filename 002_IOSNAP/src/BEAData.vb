@@ -100,7 +100,11 @@ Imports Matrix_Lib
     ''' </summary>
     Public ReadOnly Property EC As Vector
         Get
-            Return Matrix.ColSum(rowOf(NTables.VA, 0))
+            Dim v As New Vector(NTables.VA.NoCols)
+            For i As Integer = 0 To v.Count - 1
+                v(i) = Item(i)
+            Next
+            Return v
         End Get
     End Property
     Default Public ReadOnly Property Item(ByVal i As Integer) As Double
@@ -113,14 +117,6 @@ Imports Matrix_Lib
             Return NTables.RegEmployment
         End Get
     End Property
-
-    Private Shared Function rowOf(ByVal m As Matrix, ByVal r As Integer) As Matrix
-        Dim t As New Matrix(1, m.NoCols)
-        For j As Integer = 0 To m.NoCols - 1
-            t(0, j) = m(r, j)
-        Next
-        Return t
-    End Function
 
     ''' <summary>
     ''' Builds the imputed headers: base industries then the 4 government ones; base commodities,

@@ -1,18 +1,24 @@
 Public Class AggregationTests
     ''' <summary>
-    ''' Merges Agriculture and Manufacturing through frmAgg's own buttons; the InputBox that asks
-    ''' for the new aggregate's name is answered "Goods".
+    ''' Adds an aggregate through frmAgg's button; the InputBox that asks for its name is
+    ''' answered "Goods".
+    ''' </summary>
+    Private Shared Sub AddGoods(ByVal f As frmAgg)
+        Modal.WhileModal(Sub(box)
+                             For Each c As Control In Modal.AllControls(box)
+                                 If TypeOf c Is TextBox Then c.Text = "Goods"
+                             Next
+                             box.DialogResult = DialogResult.OK
+                         End Sub, Sub() f.cmdAddAgg.PerformClick())
+    End Sub
+    ''' <summary>
+    ''' Merges Agriculture and Manufacturing into Goods.
     ''' </summary>
     Private Shared Sub MergeFirstTwo(ByVal b As BEAData)
         Dim f As New frmAgg
         f.BEADat = b
         f.Show()
-        Modal.WhileModal(Sub(box)
-                            For Each c As Control In Modal.AllControls(box)
-                                If TypeOf c Is TextBox Then c.Text = "Goods"
-                            Next
-                            box.DialogResult = DialogResult.OK
-                        End Sub, Sub() f.cmdAddAgg.PerformClick())
+        AddGoods(f)
         f.lbAggs.SelectedItem = "Goods"
         For Each s In {"Agriculture", "Manufacturing"}
             f.lbMaster.SelectedItem = s
@@ -64,12 +70,7 @@ Public Class AggregationTests
         Dim f As New frmAgg
         f.BEADat = b
         f.Show()
-        Modal.WhileModal(Sub(box)
-                            For Each c As Control In Modal.AllControls(box)
-                                If TypeOf c Is TextBox Then c.Text = "Goods"
-                            Next
-                            box.DialogResult = DialogResult.OK
-                        End Sub, Sub() f.cmdAddAgg.PerformClick())
+        AddGoods(f)
         f.lbAggs.SelectedItem = "Goods"
         f.lbMaster.SelectedItem = "Services"
         f.cmdAddSect.PerformClick()
