@@ -308,7 +308,10 @@ Imports Matrix_Lib
         Next
         NTables.FinDem = y
         If RegionSelected.PCE_Table.Count = nat.PCE.Count Then NTables.PCE = RegionSelected.PCE_Table.Clone
+        ' A state as loaded holds jobs; a region built from states (several, or user-defined) holds
+        ' the units its builder saw in worksum.EmploymentStatus (frmRegMethod, MultistateForm).
         NTables.RegEmployment_JOBS = RegionSelected.getEmployment
+        If Not RegStateData.StateDt.Contains(RegionSelected) And worksum.EmploymentStatus = SummaryDat.EMPLOYMENT_FTE Then NTables.RegEmployment_JOBS *= NTables.FTE_Ratio.fte2jobs_ratio_imputed
         NTables.RegEmployment_FTE = NTables.RegEmployment_JOBS * NTables.FTE_Ratio.jobs2fte_ratio_imputed
         NTables.Employment_JOBS = NTables.RegEmployment_JOBS.Clone
         NTables.Employment_FTE = NTables.RegEmployment_FTE.Clone

@@ -79,6 +79,10 @@ Public Class DataGridViewPrinter
 
     Private Sub cell(ByVal g As Graphics, ByVal s As String, ByVal x As Single, ByVal y As Single, ByVal w As Single, ByVal h As Single, ByVal f As Font)
         g.DrawRectangle(Pens.Gray, x, y, w, h)
-        g.DrawString(s, f, Brushes.Black, New RectangleF(x + 2, y + 3, w - 4, h - 4))
+        ' The text's rectangle starts at (0, 0), the cell's corner moved there: Mono's print surface
+        ' places a string's own coordinates in other units, and draws nothing off the origin.
+        g.TranslateTransform(x + 2, y + 3)
+        g.DrawString(s, f, Brushes.Black, New RectangleF(0, 0, w - 4, h - 4))
+        g.TranslateTransform(-x - 2, -y - 3)
     End Sub
 End Class

@@ -33,18 +33,25 @@ Public Class frmMain
     ''' Loads a .dat file as a new year and makes it the active data.
     ''' </summary>
     Public Function OpenFile(ByVal path As String) As Boolean
+        ' The loader works at the imputed level in FTE; the user's level and units come back after.
+        Dim st As New GenDataStatus
+        Dim lvl = st.getAggLevel, units = st.getFTE_Type
+        st.Initiate()
         Dim pb As New programLoadingProgressBar
         pb.Show()
         pb.Refresh()
         Dim p As New String2Beadata
         Dim bd As BEAData = p.String2B(IO.File.ReadAllText(path))
         pb.Close()
+        st.setAggLevel(lvl)
+        st.setFTE_TYPE(units)
         If Not p.isSuccess Or bd.eDataState <> BEAData.DataState.Loaded Then Return False
         years.Add(bd)
         MePersonalIncomeM.Add(bd.PersonalIncome)
         MeDisposableIncomeM.Add(bd.DisposableIncome)
         YearSelect_CBoxTS.Items.Add(bd.worksum.datayear)
         YearSelect_CBoxTS.SelectedIndex = YearSelect_CBoxTS.Items.Count - 1
+        SetUnits(units)
         Return True
     End Function
 
@@ -65,14 +72,15 @@ Public Class frmMain
 
     Public Function AddTab(ByVal title As String, ByVal table As Matrix, ByVal rows As String(), ByVal cols As String(), Optional ByVal totals As Byte = 1) As TabContent
         Dim d As New DispData With {.BaseTable = table, .hdrsRow = rows, .hdrsCol = cols}
-        Dim t As New TabContent(title, totals)
+        Dim t As New TabContent(title, totals) With {.Text = title}
         t.dispdat = d
-        t.tabsize = TabControl1.ClientSize
+        ' The page is added first, so that the grid is sized to the page it fills.
+        TabControl1.TabPages.Add(t)
+        t.tabsize = t.ClientSize
         t.dispFormatGeneral = "#,##0.00"
         t.dispFormatCoefficients = "#,##0.000"
         t.dispFormatRounded = "#,##0"
         t.setup(bdat.worksum, copyHeaders)
-        TabControl1.TabPages.Add(t)
         tabStore.addTab(t)
         TabControl1.SelectedTab = t
         Return t
@@ -141,9 +149,10 @@ Public Class frmMain
         tabStore.removeTab(t)
         TabControl1.TabPages.Remove(t)
         Dim fw As New FloatingWindow With {.Text = t.Text}
+        fw.Show()
         fw.TabControl1.TabPages.Add(t)
         fw.TabControl1.SelectedTab = t
-        fw.Show()
+        t.dgvnn.PerformLayout()
         Return fw
     End Function
     Private Sub miFloat_Click(sender As Object, e As EventArgs) Handles miFloat.Click
@@ -151,16 +160,19 @@ Public Class frmMain
     End Sub
 
     Private Sub miEditMake_Click(sender As Object, e As EventArgs) Handles miEditMake.Click
+        If bdat Is Nothing Then Exit Sub
         Dim f As New FormEditMake(bdat)
         f.ShowDialog()
         DataChanged()
     End Sub
     Private Sub miEditUse_Click(sender As Object, e As EventArgs) Handles miEditUse.Click
+        If bdat Is Nothing Then Exit Sub
         Dim f As New FormEditUse(bdat)
         f.ShowDialog()
         DataChanged()
     End Sub
     Private Sub miEditFD_Click(sender As Object, e As EventArgs) Handles miEditFD.Click
+        If bdat Is Nothing Then Exit Sub
         Dim f As New FormEditFD(bdat)
         If f.ShowDialog = DialogResult.OK Then DataChanged()
     End Sub
@@ -173,6 +185,7 @@ Public Class frmMain
     End Sub
 
     Private Sub miAggregate_Click(sender As Object, e As EventArgs) Handles miAggregate.Click
+        If bdat Is Nothing Then Exit Sub
         ' Aggregation works on the imputed layout, where government is last.
         SetGovLevel(GenDataStatus.dataStatusType.ImputedGov)
         Dim f As New frmAgg
@@ -181,6 +194,7 @@ Public Class frmMain
     End Sub
 
     Private Sub miRegionalize_Click(sender As Object, e As EventArgs) Handles miRegionalize.Click
+        If bdat Is Nothing Then Exit Sub
         Dim f As New frmRegMethod
         f.bdat = bdat
         f.worksum = bdat.worksum
@@ -234,10 +248,12 @@ Public Class frmMain
         txtSummary.Text = bdat.worksum.getSummary(bdat)
     End Sub
     Private Sub miRequirements_Click(sender As Object, e As EventArgs) Handles miRequirements.Click
+        If bdat Is Nothing Then Exit Sub
         ShowRequirements()
     End Sub
 
     Private Sub miImpacts_Click(sender As Object, e As EventArgs) Handles miImpacts.Click
+        If bdat Is Nothing Then Exit Sub
         Dim f As New FormImpacts
         f.Show()
     End Sub
@@ -247,6 +263,7 @@ Public Class frmMain
     ''' in final demand, 1/2 the Type I or Type II (households closed) model.
     ''' </summary>
     Public Sub ImpactType_1_Click(sender As Object, e As EventArgs) Handles miImpactInd1.Click, miImpactInd2.Click, miImpactComm1.Click, miImpactComm2.Click
+        If bdat Is Nothing Then Exit Sub
         Dim nm As String = sender.Name
         Dim byComm As Boolean = nm Like "*Comm*"
         Dim typeII As Boolean = nm.EndsWith("2")
@@ -310,6 +327,7 @@ Public Class frmMain
         If t Is Nothing Then Exit Sub
         t.view_options.decimalsGenForm = Math.Max(0, t.view_options.decimalsGenForm + d)
         t.SetFormatContent()
+        t.dgvnn.Invalidate()
     End Sub
     Private Sub tsIncreaseDecimal_Click(sender As Object, e As EventArgs) Handles tsIncreaseDecimal.Click
         StepDecimals(1)

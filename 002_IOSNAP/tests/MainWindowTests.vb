@@ -12,6 +12,18 @@ Public Class MainWindowTests
         Assert.Equal(7 + 1, make.dgvnn.RowCount)
         Assert.Contains("Demo data", f.txtSummary.Text)
         Assert.Equal(7, f.tabStore.TabsShown.Count)
+        f.ShowRequirements()
+        Assert.All(f.TabControl1.TabPages.Cast(Of TabContent), Sub(t) Assert.Equal(t.ClientSize, t.dgvnn.Size))
+    End Sub
+
+    <Fact>
+    Public Sub MenusDoNothingUntilAFileIsOpen()
+        Dim f As New frmMain
+        For Each m In {f.miEditMake, f.miEditUse, f.miEditFD, f.miAggregate, f.miRegionalize, f.miRequirements, f.miImpacts, f.miImpactInd1}
+            m.PerformClick()
+        Next
+        Assert.Equal(0, f.TabControl1.TabCount)
+        f.Dispose()
     End Sub
 
     <Fact>

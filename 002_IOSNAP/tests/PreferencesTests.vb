@@ -58,6 +58,23 @@ Public Class PreferencesTests
     End Sub
 
     <Fact>
+    Public Sub AFileOpenedUnderJobsKeepsItsJobsAndTheUsersChoice()
+        Dim f As frmMain = Demo.MainWindow()
+        Dim jobs = f.bdat.NTables.Employment_JOBS.Clone
+        f.miGovFedState.PerformClick()
+        f.miUnitsJobs.PerformClick()
+        Assert.True(f.OpenFile(Demo.Path))
+        Dim n = f.bdat.NTables
+        Assert.Equal(jobs.toArray, n.Employment_JOBS.toArray)
+        Assert.Equal(jobs(3) + jobs(4), Tab(f, "Employment").dispdat.BaseTable(3, 0), 9)
+        Assert.Equal(5, Tab(f, "Make Table").dispdat.BaseTable.NoRows)
+        Assert.True(f.miGovFedState.Checked And f.miUnitsJobs.Checked And Not f.miUnitsFTE.Checked)
+        Assert.Contains("Employment Units" & vbTab & vbTab & vbTab & "Jobs", f.txtSummary.Text)
+        f.miGovImputed.PerformClick()
+        f.miUnitsFTE.PerformClick()
+    End Sub
+
+    <Fact>
     Public Sub DecimalButtonsChangeTheActiveTabsFormat()
         Dim f As frmMain = Demo.MainWindow()
         Dim t As TabContent = f.TabControl1.SelectedTab

@@ -52,6 +52,20 @@ Public Class RegionalizationTests
         For i As Integer = 0 To g.Count - 1
             Assert.Equal(ca(i) + tx(i), g(i), 6)
         Next
+        Dim jobs = f.bdat.RegStateData.GetState("CA").getEmployment + f.bdat.RegStateData.GetState("TX").getEmployment
+        f.EditCrosshauling = False
+        f.ApplyRegion()
+        EmploymentIsOnceFTE(f.bdat.NTables, jobs)
+    End Sub
+
+    ''' <summary>
+    ''' The regionalized employment: jobs as given, FTE those jobs times the FTE ratio once.
+    ''' </summary>
+    Private Shared Sub EmploymentIsOnceFTE(ByVal n As NatTables, ByVal jobs As Vector)
+        For i As Integer = 0 To jobs.Count - 1
+            Assert.Equal(jobs(i), n.Employment_JOBS(i), 9)
+            Assert.Equal(jobs(i) * n.FTE_Ratio.jobs2fte_ratio_imputed(i), n.Employment_FTE(i), 9)
+        Next
     End Sub
 
     <Fact>
@@ -75,6 +89,10 @@ Public Class RegionalizationTests
         Assert.True(f.bdat.worksum.IsRegionalizationUserDefined)
         Assert.All(f.bdat.RegionSelected.getGDP.toArray, Sub(v) Assert.Equal(100.0, v))
         Assert.All(f.bdat.RegionSelected.getEC.toArray, Sub(v) Assert.Equal(60.0, v))
+        ' The grid showed employment in FTE, the units chosen.
+        f.EditCrosshauling = False
+        f.ApplyRegion()
+        EmploymentIsOnceFTE(f.bdat.NTables, New Vector(Enumerable.Repeat(10.0, f.bdat.N_INDUSTRIES).ToArray) * f.bdat.NTables.FTE_Ratio.fte2jobs_ratio_imputed)
     End Sub
 
     <Fact>
