@@ -15,6 +15,7 @@ Public Class DataGridViewPrinter
     Private titleColor As Color
     Private rowStart As Integer = 0
     Private colStart As Integer = 0
+    Private cellFormat As New StringFormat(StringFormatFlags.NoWrap)
 
     Public Sub New(ByVal dgv As DataGridView, ByVal document As PrintDocument, ByVal _centerOnPage As Boolean, ByVal _withTitle As Boolean,
                    ByVal _titleText As String, ByVal _titleFont As Font, ByVal _titleColor As Color, ByVal _withPaging As Boolean, ByVal _stretch As Boolean)
@@ -27,18 +28,22 @@ Public Class DataGridViewPrinter
     ''' Draws one page; True while pages remain.
     ''' </summary>
     Public Function DrawDataGridView(ByVal g As Graphics) As Boolean
+        ' Drawn in points, the unit in which every print surface places and measures text alike;
+        ' the page's hundredths of an inch, and the grid's pixels taken as such, are scaled by k.
+        g.PageUnit = GraphicsUnit.Point
+        Const k As Single = 0.72F
         Dim m As Margins = doc.DefaultPageSettings.Margins
         Dim b As Rectangle = doc.DefaultPageSettings.Bounds
-        Dim left As Single = m.Left, top As Single = m.Top
-        Dim width As Single = b.Width - m.Left - m.Right, bottom As Single = b.Height - m.Bottom
+        Dim left As Single = m.Left * k, top As Single = m.Top * k
+        Dim width As Single = b.Width - m.Left - m.Right, bottom As Single = (b.Height - m.Bottom) * k
         Dim font As Font = grid.Font
-        Dim rh As Single = font.GetHeight(g) + 6
+        Dim rh As Single = g.MeasureString("0", font).Height + 4
         If withTitle Then
             g.DrawString(titleText, titleFont, New SolidBrush(titleColor), left, top)
-            top += titleFont.GetHeight(g) + 6
+            top += g.MeasureString(titleText, titleFont).Height + 4
         End If
         Dim hw As Single = grid.RowHeadersWidth
-        Dim scale As Single = 1
+        Dim scale As Single = k
         Dim cols As New List(Of Integer)
         Dim used As Single = hw
         For c As Integer = colStart To grid.ColumnCount - 1
@@ -46,8 +51,8 @@ Public Class DataGridViewPrinter
             cols.Add(c)
             used += grid.Columns(c).Width
         Next
-        If stretch Or Not withPaging Then scale = width / used
-        If centerOnPage And used * scale < width Then left += (width - used * scale) / 2
+        If stretch Or Not withPaging Then scale = k * width / used
+        If centerOnPage And used * scale < width * k Then left += (width * k - used * scale) / 2
         Dim y As Single = top
         Dim x As Single = left + hw * scale
         For Each c As Integer In cols
@@ -79,10 +84,6 @@ Public Class DataGridViewPrinter
 
     Private Sub cell(ByVal g As Graphics, ByVal s As String, ByVal x As Single, ByVal y As Single, ByVal w As Single, ByVal h As Single, ByVal f As Font)
         g.DrawRectangle(Pens.Gray, x, y, w, h)
-        ' The text's rectangle starts at (0, 0), the cell's corner moved there: Mono's print surface
-        ' places a string's own coordinates in other units, and draws nothing off the origin.
-        g.TranslateTransform(x + 2, y + 3)
-        g.DrawString(s, f, Brushes.Black, New RectangleF(0, 0, w - 4, h - 4))
-        g.TranslateTransform(-x - 2, -y - 3)
+        g.DrawString(s, f, Brushes.Black, New RectangleF(x + 1, y + 2, w - 2, h - 2), cellFormat)
     End Sub
 End Class
