@@ -134,11 +134,13 @@ Public Class frmMain
     Private Sub miExit_Click(sender As Object, e As EventArgs) Handles miExit.Click
         Close()
     End Sub
+    ' After a tab is removed, the one selected in its place is shown (Mono leaves it hidden).
     Private Sub miCloseTab_Click(sender As Object, e As EventArgs) Handles miCloseTab.Click
         Dim t As TabContent = TabControl1.SelectedTab
         If t Is Nothing Then Exit Sub
         tabStore.removeTab(t)
         TabControl1.TabPages.Remove(t)
+        TabControl1.SelectedTab?.Show()
     End Sub
     ''' <summary>
     ''' Moves the current tab into a window of its own.
@@ -148,6 +150,7 @@ Public Class frmMain
         If t Is Nothing Then Return Nothing
         tabStore.removeTab(t)
         TabControl1.TabPages.Remove(t)
+        TabControl1.SelectedTab?.Show()
         Dim fw As New FloatingWindow With {.Text = t.Text}
         fw.Show()
         fw.TabControl1.TabPages.Add(t)

@@ -27,9 +27,11 @@ Public Class FloatingWindowTests
     <Fact>
     Public Sub FloatedTabExportsAWorkbookWithItsValues()
         Dim f As frmMain = Demo.MainWindow()
+        f.Show()
         f.TabControl1.SelectedIndex = 0
         Dim fw = f.FloatTab()
         Assert.DoesNotContain("Make Table", f.TabControl1.TabPages.Cast(Of TabPage).Select(Function(p) p.Text))
+        Assert.True(f.TabControl1.SelectedTab.Visible)
         Dim t As TabContent = fw.TabControl1.SelectedTab
         Assert.Equal("Make Table", t.Text)
         Dim path = IO.Path.Combine(IO.Path.GetTempPath, "export" & Now.Ticks & ".xlsx")
