@@ -46,12 +46,12 @@ Public Class frmMain
         st.setAggLevel(lvl)
         st.setFTE_TYPE(units)
         If Not p.isSuccess Or bd.eDataState <> BEAData.DataState.Loaded Then Return False
+        bd.worksum.EmploymentStatus = If(units = GenDataStatus.dataEmpStatus.FTE_BASED, SummaryDat.EMPLOYMENT_FTE, SummaryDat.EMPLOYMENT_JOBS)
         years.Add(bd)
         MePersonalIncomeM.Add(bd.PersonalIncome)
         MeDisposableIncomeM.Add(bd.DisposableIncome)
         YearSelect_CBoxTS.Items.Add(bd.worksum.datayear)
         YearSelect_CBoxTS.SelectedIndex = YearSelect_CBoxTS.Items.Count - 1
-        SetUnits(units)
         Return True
     End Function
 
@@ -134,10 +134,12 @@ Public Class frmMain
     Private Sub miExit_Click(sender As Object, e As EventArgs) Handles miExit.Click
         Close()
     End Sub
-    ' After a tab is removed, the one selected in its place is shown (Mono leaves it hidden).
     Private Sub miCloseTab_Click(sender As Object, e As EventArgs) Handles miCloseTab.Click
         Dim t As TabContent = TabControl1.SelectedTab
-        If t Is Nothing Then Exit Sub
+        If t IsNot Nothing Then RemoveTab(t)
+    End Sub
+    ' After a tab is removed, the one selected in its place is shown (Mono leaves it hidden).
+    Private Sub RemoveTab(ByVal t As TabContent)
         tabStore.removeTab(t)
         TabControl1.TabPages.Remove(t)
         TabControl1.SelectedTab?.Show()
@@ -148,9 +150,7 @@ Public Class frmMain
     Public Function FloatTab() As FloatingWindow
         Dim t As TabContent = TabControl1.SelectedTab
         If t Is Nothing Then Return Nothing
-        tabStore.removeTab(t)
-        TabControl1.TabPages.Remove(t)
-        TabControl1.SelectedTab?.Show()
+        RemoveTab(t)
         Dim fw As New FloatingWindow With {.Text = t.Text}
         fw.Show()
         fw.TabControl1.TabPages.Add(t)
