@@ -90,6 +90,8 @@ Public Class frmMain
     ''' Shows the active data's tables, at the chosen government level, and its summary.
     ''' </summary>
     Public Sub BuildTabs()
+        ' Mono keeps the index of a selected last page while the pages are cleared; the first is selected before.
+        TabControl1.SelectedIndex = 0
         TabControl1.TabPages.Clear()
         tabStore = New TabStorage
         Dim n As NatTables = bdat.NTables
@@ -138,8 +140,10 @@ Public Class frmMain
         Dim t As TabContent = TabControl1.SelectedTab
         If t IsNot Nothing Then RemoveTab(t)
     End Sub
-    ' After a tab is removed, the one selected in its place is shown (Mono leaves it hidden).
+    ' After a tab is removed, the one selected in its place is shown (Mono leaves it hidden);
+    ' the last one gives its place to the one before it first, as Mono would keep its index.
     Private Sub RemoveTab(ByVal t As TabContent)
+        If TabControl1.SelectedIndex = TabControl1.TabCount - 1 Then TabControl1.SelectedIndex -= 1
         tabStore.removeTab(t)
         TabControl1.TabPages.Remove(t)
         TabControl1.SelectedTab?.Show()

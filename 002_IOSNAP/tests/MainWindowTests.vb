@@ -27,6 +27,19 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub TheLastTabClosesFloatsAndRebuildsWhileItHasTheFocus()
+        Dim f As frmMain = Demo.MainWindow()
+        f.Show()
+        For Each act As Action In {Sub() f.miCloseTab.PerformClick(), Sub() f.FloatTab().Close(), Sub() f.BuildTabs()}
+            f.TabControl1.SelectedIndex = f.TabControl1.TabCount - 1
+            f.TabControl1.SelectedTab.Controls(0).Focus()
+            act()
+            Assert.True(f.TabControl1.SelectedTab.Visible)
+        Next
+        Assert.Equal(7, f.TabControl1.TabCount)
+    End Sub
+
+    <Fact>
     Public Sub SaveFromTheWindowLoadsBackEqual()
         Dim f As frmMain = Demo.MainWindow()
         Dim path As String = IO.Path.GetTempFileName
