@@ -59,11 +59,18 @@ Public Class frmMain
     ''' Writes the active data, in the imputed government layout that Beadata2String writes.
     ''' </summary>
     Public Sub SaveFile(ByVal path As String)
+        IO.File.WriteAllText(path, Imputed(Function() B2String(bdat)))
+    End Sub
+    ''' <summary>
+    ''' Runs job in the imputed layout, the one that NatTables' setters, the edit and region forms
+    ''' and the state data work in, and sets the user's government level back after.
+    ''' </summary>
+    Private Function Imputed(Of T)(ByVal job As Func(Of T)) As T
         Dim lvl = bdat.GovernmentAggStatus.getAggLevel
         bdat.GovernmentAggStatus.setAggLevel(GenDataStatus.dataStatusType.ImputedGov)
-        IO.File.WriteAllText(path, B2String(bdat))
+        Imputed = job()
         bdat.GovernmentAggStatus.setAggLevel(lvl)
-    End Sub
+    End Function
 
     Private Sub YearSelect_CBoxTS_SelectedIndexChanged(sender As Object, e As EventArgs) Handles YearSelect_CBoxTS.SelectedIndexChanged
         bdat = years(YearSelect_CBoxTS.SelectedIndex)
@@ -168,23 +175,20 @@ Public Class frmMain
 
     Private Sub miEditMake_Click(sender As Object, e As EventArgs) Handles miEditMake.Click
         If bdat Is Nothing Then Exit Sub
-        Dim f As New FormEditMake(bdat)
-        f.ShowDialog()
+        Imputed(Function() New FormEditMake(bdat).ShowDialog())
         DataChanged()
     End Sub
     Private Sub miEditUse_Click(sender As Object, e As EventArgs) Handles miEditUse.Click
         If bdat Is Nothing Then Exit Sub
-        Dim f As New FormEditUse(bdat)
-        f.ShowDialog()
+        Imputed(Function() New FormEditUse(bdat).ShowDialog())
         DataChanged()
     End Sub
     Private Sub miEditFD_Click(sender As Object, e As EventArgs) Handles miEditFD.Click
         If bdat Is Nothing Then Exit Sub
-        Dim f As New FormEditFD(bdat)
-        If f.ShowDialog = DialogResult.OK Then DataChanged()
+        If Imputed(Function() New FormEditFD(bdat).ShowDialog()) = DialogResult.OK Then DataChanged()
     End Sub
     Private Sub EditState_Click(sender As Object, e As EventArgs)
-        Dim f As New FormEditState(bdat, sender.Tag, sender.Text)
+        Dim f As FormEditState = Imputed(Function() New FormEditState(bdat, sender.Tag, sender.Text))
         If f.ShowDialog = DialogResult.OK And f.isChangeApproved Then
             bdat.RegStateData.replaceState(sender.Tag, f.newStatData)
             DataChanged()
@@ -205,7 +209,7 @@ Public Class frmMain
         Dim f As New frmRegMethod
         f.bdat = bdat
         f.worksum = bdat.worksum
-        If f.ShowDialog = DialogResult.OK Then ApplyRegion()
+        If Imputed(Function() f.ShowDialog()) = DialogResult.OK Then ApplyRegion()
     End Sub
     ''' <summary>
     ''' Regionalizes the active data to bdat.RegionSelected; with EditCrosshauling the user then
@@ -215,7 +219,7 @@ Public Class frmMain
         bdat.CrossHauling = Nothing
         bdat.Regionalize()
         If EditCrosshauling Then
-            Dim q As Vector = Matrix.ColSum(bdat.NTables.Make)
+            Dim q As Vector = Imputed(Function() Matrix.ColSum(bdat.NTables.Make))
             Dim f As New FormEditCrosshauling
             f.setDialogFrm()
             f.data.BaseTable = New Matrix(q.Count, 3)
@@ -292,11 +296,7 @@ Public Class frmMain
         Dim r As Matrix = bdat.Impacts(v, byComm, typeII, supply)
         Dim cols As New List(Of String)({"Output", "Employment"})
         cols.AddRange(bdat.hdrVA)
-        Dim lvl = bdat.GovernmentAggStatus.getAggLevel
-        bdat.GovernmentAggStatus.setAggLevel(GenDataStatus.dataStatusType.ImputedGov)
-        Dim t As TabContent = AddTab(title, r, bdat.NTables.hdrInd, cols.ToArray, 0)
-        bdat.GovernmentAggStatus.setAggLevel(lvl)
-        Return t
+        Return Imputed(Function() AddTab(title, r, bdat.NTables.hdrInd, cols.ToArray, 0))
     End Function
 
     ''' <summary>

@@ -89,4 +89,25 @@ Public Class EditTests
         b.RegStateData.replaceState("TX", f.newStatData)
         Assert.Equal(Math.Round(gdp + 50, 2), b.RegStateData.GetState("TX").GDP_base(1), 6)
     End Sub
+
+    <Fact>
+    Public Sub EditsFromTheMenuUnderFederalAndStateDetailWorkInTheImputedLayout()
+        Dim f As frmMain = Demo.MainWindow()
+        f.SetGovLevel(GenDataStatus.dataStatusType.FedStateLocal)
+        Dim rows As Integer = 0
+        Modal.WhileModal(Sub(box)
+                             If TypeOf box Is FormEditState Then rows = CType(box, FormEditState).dgvnn.RowCount : box.Close()
+                             If TypeOf box Is FormEditMake Then
+                                 CType(box, FormEditMake).dgvnn(0, 0).Value = "476.00"
+                                 CType(box, FormEditMake).ProceedButton.PerformClick()
+                             End If
+                         End Sub, Sub()
+                                      f.miEditState.DropDownItems(0).PerformClick()
+                                      f.miEditMake.PerformClick()
+                                  End Sub)
+        f.SetGovLevel(GenDataStatus.dataStatusType.ImputedGov)
+        Assert.Equal(f.bdat.NTables.getIndustryHeadersImputed.Length, rows)
+        Assert.Equal(476.0, f.bdat.NTables.Make(0, 0), 6)
+        Assert.Equal(7, f.bdat.NTables.Make.NoRows)
+    End Sub
 End Class

@@ -96,6 +96,33 @@ Public Class RegionalizationTests
     End Sub
 
     <Fact>
+    Public Sub UserDefinedRegionAndCrossHaulingFromTheMenuUnderFederalAndStateDetail()
+        Dim f As frmMain = Demo.MainWindow()
+        Dim tx = f.bdat.RegStateData.GetState("TX").getGDP, rows As Integer = 0
+        f.SetGovLevel(GenDataStatus.dataStatusType.FedStateLocal)
+        Modal.WhileModal(Sub(box)
+                             If box.Tag IsNot Nothing Then Exit Sub
+                             box.Tag = True
+                             If TypeOf box Is FormEditCrosshauling Then
+                                 rows = CType(box, FormEditCrosshauling).dgv3.RowCount
+                                 CType(box, FormEditCrosshauling).OK_Button.PerformClick()
+                                 Exit Sub
+                             End If
+                             Dim r As frmRegMethod = box
+                             r.rbUserDefMain.Checked = True
+                             r.comboBoxStateSelection.SelectedItem = "Texas"
+                             r.tboxRegionName.Text = "My region"
+                             r.CheckBox1.Checked = True
+                             Modal.WhileModal(Sub(d) CType(d, RegionalDataEntryForm).cmdOK.PerformClick(), Sub() r.cmdOk.PerformClick())
+                         End Sub, Sub() f.miRegionalize.PerformClick())
+        f.SetGovLevel(GenDataStatus.dataStatusType.ImputedGov)
+        f.EditCrosshauling = False
+        Assert.Equal("My region", f.bdat.worksum.regby)
+        Assert.Equal(tx.toArray, f.bdat.RegionSelected.getGDP.toArray)
+        Assert.Equal(f.bdat.NTables.getCommHeadersImputed.Length, rows)
+    End Sub
+
+    <Fact>
     Public Sub CrossHaulingLowersTheSupplyPercentage()
         Dim f As frmMain = Demo.MainWindow()
         Choose(f, Sub(r) r.RegionComboBox.SelectedItem = "Texas")
