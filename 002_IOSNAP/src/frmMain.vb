@@ -316,7 +316,8 @@ Public Class frmMain
     End Sub
     Public Sub SetUnits(ByVal u As GenDataStatus.dataEmpStatus)
         bdat.GovernmentAggStatus.setFTE_TYPE(u)
-        bdat.worksum.EmploymentStatus = If(u = GenDataStatus.dataEmpStatus.FTE_BASED, SummaryDat.EMPLOYMENT_FTE, SummaryDat.EMPLOYMENT_JOBS)
+        ' The units are process-wide, so every loaded year records them, as the region forms read them there.
+        For Each y As BEAData In years : y.worksum.EmploymentStatus = If(u = GenDataStatus.dataEmpStatus.FTE_BASED, SummaryDat.EMPLOYMENT_FTE, SummaryDat.EMPLOYMENT_JOBS) : Next
         miUnitsFTE.Checked = u = GenDataStatus.dataEmpStatus.FTE_BASED
         miUnitsJobs.Checked = Not miUnitsFTE.Checked
         BuildTabs()

@@ -72,6 +72,8 @@ Public Class PreferencesTests
         Assert.Contains("Employment Units" & vbTab & vbTab & vbTab & "Jobs", f.txtSummary.Text)
         f.miGovImputed.PerformClick()
         f.miUnitsFTE.PerformClick()
+        ' The years opened before, whose region forms read the units from their own summaries, follow too.
+        Assert.All(f.years, Sub(y) Assert.Equal("FTE", y.worksum.EmploymentStatus))
     End Sub
 
     <Fact>
