@@ -317,7 +317,9 @@ Public Class frmMain
     Public Sub SetUnits(ByVal u As GenDataStatus.dataEmpStatus)
         bdat.GovernmentAggStatus.setFTE_TYPE(u)
         ' The units are process-wide, so every loaded year records them, as the region forms read them there.
-        For Each y As BEAData In years : y.worksum.EmploymentStatus = If(u = GenDataStatus.dataEmpStatus.FTE_BASED, SummaryDat.EMPLOYMENT_FTE, SummaryDat.EMPLOYMENT_JOBS) : Next
+        For Each y As BEAData In years
+            y.worksum.EmploymentStatus = If(u = GenDataStatus.dataEmpStatus.FTE_BASED, SummaryDat.EMPLOYMENT_FTE, SummaryDat.EMPLOYMENT_JOBS)
+        Next
         miUnitsFTE.Checked = u = GenDataStatus.dataEmpStatus.FTE_BASED
         miUnitsJobs.Checked = Not miUnitsFTE.Checked
         BuildTabs()
