@@ -112,17 +112,19 @@ namespace Matrix_Lib
         }
         public static bool operator ==(Vector Vect1, Vector Vect2)
         {
+            if (ReferenceEquals(Vect1, Vect2)) return true;
+            if (ReferenceEquals(Vect1, null) || ReferenceEquals(Vect2, null)) return false;
             return (IsEqual(Vect1.in_Vect, Vect2.in_Vect));
         }
         public static bool operator !=(Vector Vect1, Vector Vect2)
         {
-            return !(IsEqual(Vect1.in_Vect, Vect2.in_Vect));
+            return !(Vect1 == Vect2);
         }
         public override bool Equals(object obj)
         {
             try
             {
-                // A failed cast, a null argument or a length mismatch inside IsEqual all end up
+                // A failed cast or a length mismatch inside IsEqual end up
                 // here as false instead of an exception.
                 return (this == (Vector)(obj)); 
             }
@@ -134,7 +136,7 @@ namespace Matrix_Lib
         public bool Equals(Vector obj)
         {
             if (ReferenceEquals(null, obj)) return false;
-            return ReferenceEquals(this, obj) || Equals(obj.in_Vect, in_Vect);
+            return ReferenceEquals(this, obj) || Equals((object)obj);
         }
 
         //Scalar operations
@@ -323,7 +325,8 @@ namespace Matrix_Lib
 
         public override int GetHashCode()
         {
-            return (in_Vect != null ? in_Vect.GetHashCode() : 0);
+            // Equal vectors (within IsEqual's tolerance) always have the same length.
+            return (in_Vect != null ? in_Vect.Length : 0);
         }
 
        

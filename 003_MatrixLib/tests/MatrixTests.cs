@@ -37,6 +37,16 @@ public class MatrixTests
     }
 
     [Fact]
+    public void VectorsWithEqualValuesAreEqualAndNullIsNot()
+    {
+        var a = new Vector(new[] { 1.0, 2 });
+        var b = new Vector(new[] { 1.0, 2 });
+        Assert.True(a.Equals(b));
+        Assert.False(a == null);
+        Assert.True(a != null);
+    }
+
+    [Fact]
     public void InverseOfHandWorkedMatrix()
     {
         var inv = Matrix.Inverse(new Matrix(new double[,] { { 4, 7 }, { 2, 6 } }));
