@@ -49,7 +49,7 @@ Public Class LoadDemoData
             ' one-row range such as B8:L8 would be taken as column names and return no rows. Excel
             ' 8.0 selects the .xls workbook format. The Jet 4.0 provider exists only for 32-bit
             ' processes, so this fails when the program runs as 64-bit.
-            connection = New OleDbConnection(String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source='" + sfDatExcel + "';Extended Properties=""Excel 8.0;HDR=NO"""))
+            connection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source='" + sfDatExcel + "';Extended Properties=""Excel 8.0;HDR=NO""")
             connection.Open()
 
             sHead = "<year>" + vbCrLf

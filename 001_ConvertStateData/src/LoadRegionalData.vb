@@ -9,9 +9,6 @@ Module LoadRegionalData
         Dim dt As New DataTable
         Dim workstr As String
         Dim fileyear As String
-        ' setStatesNames can run only once per process: StatesList.Add throws ArgumentException
-        ' for a key already present, and this call is outside the Try, so it would fail before any
-        ' output is written.
         setStatesNames()
         ' The year is the four characters just before the last four, so the name must end in the
         ' year plus a three-letter extension: "out2005.txt" gives "2005". A name shorter than
@@ -29,7 +26,7 @@ Module LoadRegionalData
             ' HDR=NO makes the first row of every range data rather than column names, so
             ' [USA$B8:BR8] returns one data row. The Jet 4.0 provider reads .xls workbooks and
             ' runs only in a 32-bit process.
-            conn = New OleDbConnection(String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source='" & filename & "';Extended Properties=""Excel 8.0;HDR=NO"""))
+            conn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source='" & filename & "';Extended Properties=""Excel 8.0;HDR=NO""")
             conn.Open()
             Dim i, j As Integer
             workstr = "<year>" & vbCrLf
@@ -906,6 +903,7 @@ Module LoadRegionalData
     ''' </summary>
     Public Sub setStatesNames()
 
+        StatesList.Clear()
         StatesList.Add("AL", "Alabama")
         StatesList.Add("AK", "Alaska")
         StatesList.Add("AZ", "Arizona")

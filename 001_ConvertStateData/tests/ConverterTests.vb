@@ -35,9 +35,6 @@ Public Class ConverterTests
     ''' file; any other box (a message) is closed.
     ''' </summary>
     Private Shared Function Convert(ByVal regional As Boolean?, ByVal path As String) As Form1
-        ' Both loaders fill the state names once per program run (LoadRegionalData.vb:12); each
-        ' test is a fresh run.
-        LoadRegionalData.StatesList.Clear()
         Messages = 0
         Dim f As New Form1
         Modal.WhileModal(Sub(box)
@@ -85,6 +82,8 @@ Public Class ConverterTests
         Assert.Matches("<tableVA>\s*801\t802", t)
         Assert.Contains("<value WY>", t)
         Assert.Contains("</year>", t)
+        ' Another conversion in the same run fills the state names again.
+        Assert.Equal(t, Convert(False, path).rtb.Text)
     End Sub
 
     <Fact>
