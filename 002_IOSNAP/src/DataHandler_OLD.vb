@@ -128,6 +128,7 @@ Public Class DataHandler_OLD
                 dat.Add(line.Substring(line.IndexOf(vbTab) + 1))
             End If
         End While
+        txtReader.Close()
         ' Import values are negated in place. This assumes an Imp block was loaded with
         ' N_COMMODITIES + 1 columns.
         For c = 0 To BeaDat.N_COMMODITIES
@@ -231,6 +232,7 @@ Public Class DataHandler_OLD
                 dat.Add(line.Substring(line.IndexOf(vbTab) + 1))
             End If
         End While
+        txtReader.Close()
         For c = 0 To BeaDat.N_COMMODITIES
             BeaDat.Import(0, c) = (-1.0) * BeaDat.Import(0, c)
         Next

@@ -90,21 +90,22 @@ Public Class FormEditCrosshauling
         ' The old values are kept so an out-of-range entry can be rolled back.
         Dim pre As Double = data.BaseTable(i, j)
         Dim pre_2 As Double = data.BaseTable(i, 1)
+        Dim parsed As Boolean = True
 
         If i < data.BaseTable.NoRows AndAlso j < data.BaseTable.NoCols Then
-            Double.TryParse(dc.Value, data.BaseTable(i, j))
+            parsed = Double.TryParse(dc.Value, data.BaseTable(i, j))
         End If
 
         ' Only column 0 is bounds-checked because it is the only editable column. 0 and 1 are both
-        ' allowed.
-        If data.BaseTable(i, 0) > 1 Or data.BaseTable(i, 0) < 0 Then
+        ' allowed; an entry that is not a number is rolled back too.
+        If Not parsed Or data.BaseTable(i, 0) > 1 Or data.BaseTable(i, 0) < 0 Then
             MsgBox("Error: One or more invalid entries, Cross-hauling ratio must be between 0 and 1")
             data.BaseTable(i, j) = pre
             data.BaseTable(i, 1) = pre_2
             ' The table is restored before the cell is written back, so the nested
             ' CellValueChanged this write raises finds the value equal to pre and exits at the
             ' equality check.
-            Double.TryParse(pre, dc.Value)
+            dc.Value = pre
             Exit Sub
         Else
             If dc.Value = pre Then Exit Sub
@@ -153,9 +154,8 @@ Public Class FormEditCrosshauling
     Private Sub Paste(ByVal overwriteSelectiona As Boolean)
 
         Dim s As String = Clipboard.GetText
-        ' Splitting on CR alone leaves the LF at the start of the next row, which the Trim below
-        ' removes.
-        Dim rows() As String = s.Split(Chr(13)) 'Splits textlines in string to rows
+        ' Lines end in CRLF or LF.
+        Dim rows() As String = s.Replace(vbCrLf, vbLf).Split(Chr(10)) 'Splits textlines in string to rows
 
         Dim iCounter As Integer = 0
         Dim jCounter As Integer = 0
@@ -169,9 +169,9 @@ Public Class FormEditCrosshauling
         ' the grid untouched.
         For Each row As String In rows
 
-            ' The segment after the final line break is skipped. It is empty when the copied text
-            ' ends with a line break.
-            If iCounter <> total - 1 Then
+            ' The segment after the final line break is skipped when it is empty, as it is when the
+            ' copied text ends with a line break.
+            If iCounter <> total - 1 OrElse row.Trim <> "" Then
                 Dim sSplit() As String = row.Split(Chr(9)) 'Splits row into items/cols
                 sSplit(0) = sSplit(0).Trim
 
@@ -181,7 +181,8 @@ Public Class FormEditCrosshauling
                     ' Only the first clipboard column is used, and only rows that fit below the
                     ' first selected cell.
                     If jCounter = 0 And iCounter < dgv3.RowCount - dgv3.SelectedCells(0).RowIndex Then
-                        If CDbl(sI.Trim({Chr(32)})) > 1 Then
+                        Dim ratio As Double
+                        If Not Double.TryParse(sI.Trim({Chr(32)}), ratio) OrElse ratio > 1 OrElse ratio < 0 Then
                             error_val = error_val + 1
                         End If
                     End If
@@ -196,7 +197,7 @@ Public Class FormEditCrosshauling
 
         'PASTE
         s = Clipboard.GetText
-        rows = s.Split(Chr(13)) 'Splits textlines in string to rows
+        rows = s.Replace(vbCrLf, vbLf).Split(Chr(10)) 'Splits textlines in string to rows
 
         iCounter = 0
         jCounter = 0
@@ -210,7 +211,7 @@ Public Class FormEditCrosshauling
         End If
 
         For Each row As String In rows
-            If iCounter <> total - 1 Then
+            If iCounter <> total - 1 OrElse row.Trim <> "" Then
                 Dim sSplit() As String = row.Split(Chr(9)) 'Splits row into items/cols
                 sSplit(0) = sSplit(0).Trim
 
@@ -222,7 +223,7 @@ Public Class FormEditCrosshauling
                     If jCounter = 0 And iCounter < dgv3.RowCount - dgv3.SelectedCells(0).RowIndex Then
                         ' Each write raises CellValueChanged, which validates it again and
                         ' rescales column 1.
-                        dgv3.Rows(iCounter + dgv3.SelectedCells(0).RowIndex).Cells(jCounter + dgv3.SelectedCells(0).ColumnIndex).Value = sI.Trim({Chr(32)})
+                        dgv3.Rows(iCounter + dgv3.SelectedCells(0).RowIndex).Cells(jCounter).Value = sI.Trim({Chr(32)})
                     End If
 
                     jCounter = jCounter + 1

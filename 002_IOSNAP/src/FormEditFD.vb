@@ -67,13 +67,15 @@ Public Class FormEditFD
 
     End Sub
     Private Sub TextBox_keyPress(sender As Object, e As KeyPressEventArgs)
-        'e.Handled suppresses the key entering in the TextBox
-        If Not IsNumeric(CType(e.KeyChar.ToString, Char)) And (CType(e.KeyChar.ToString, Char) <> ".") Then e.Handled = True
+        'e.Handled suppresses the key entering in the TextBox; digits, ".", "-" and control keys such as Backspace get through
+        If Not IsNumeric(CType(e.KeyChar.ToString, Char)) And (CType(e.KeyChar.ToString, Char) <> ".") And e.KeyChar <> "-"c And Not Char.IsControl(e.KeyChar) Then e.Handled = True
 
     End Sub
 
 
     Private Sub dgvnn_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles dgvnn.EditingControlShowing
+        ' The grid reuses its text box, so the handler is attached once.
+        RemoveHandler CType(e.Control, TextBox).KeyPress, AddressOf TextBox_keyPress
         AddHandler CType(e.Control, TextBox).KeyPress, AddressOf TextBox_keyPress
 
     End Sub

@@ -315,7 +315,8 @@ Public Class FormEditMake
         If Not isEdited Then
 
             headersListBox.SelectedIndex = dgvnn.CurrentRow.Index
-        Else
+        ElseIf x2 >= 0 And y2 >= 0 Then
+            ' A header click (index -1) has no cell to move.
             dgvnn.Rows(headersListBox.SelectedIndex).Cells(x2).Selected = True
             dgvnn.Rows(y2).Cells(x2).Selected = False
             dgvnn.CurrentCell = dgvnn.Rows(headersListBox.SelectedIndex).Cells(x2)
@@ -472,13 +473,14 @@ Public Class FormEditMake
         ' f is the edited row total over the original row total. For example, an industry whose
         ' row went from 100.00 to 120.00 gives f = 1.2, so its use column, value-added column and
         ' both employment figures (jobs and FTE) are multiplied by 1.2. If the original row sums to zero,
-        ' Double division gives NaN or Infinity, and that value is written into those figures.
-        f = nc / oc
+        ' there is no factor, and those figures stay as they are.
+        f = If(oc <> 0, nc / oc, 1.0)
 
-        ' Only the make rows go into the new make matrix; the imports row was handled above.
+        ' Only the make rows go into the new make matrix; the imports row was handled above. Only
+        ' the edited row comes from the two-decimal grid text; the others keep their stored values.
         For p As Integer = 0 To bdat.NTables.Make.NoRows - 1
             For q As Integer = 0 To bdat.NTables.Make.NoCols - 1
-                ec(p, q) = dgvnn.Rows(p).Cells(q).Value
+                ec(p, q) = If(p = idx, dgvnn.Rows(p).Cells(q).Value, bdat.NTables.Make(p, q))
             Next
         Next
 
@@ -527,6 +529,8 @@ Public Class FormEditMake
 
     Private Sub dgvnn_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles dgvnn.EditingControlShowing
         ' Every column is a plain text column, so the editing control is always a TextBox.
+        ' The grid reuses its text box, so the handler is attached once.
+        RemoveHandler DirectCast(e.Control, TextBox).KeyPress, AddressOf TextBox_keyPress
         AddHandler DirectCast(e.Control, TextBox).KeyPress, AddressOf TextBox_keyPress
 
     End Sub

@@ -189,8 +189,8 @@ Public Class FormEditState
         Dim gdp As Double = 0.0
 
         ' Only rows flagged by the balance check are tested here; editing a row that was never
-        ' flagged does not flag it.
-        If dgvnn.Rows(yidx).Cells(4).Style.BackColor = Color.Tomato Then
+        ' flagged does not flag it. A row with a cell that is not a number stays flagged.
+        If dgvnn.Rows(yidx).Cells(4).Style.BackColor = Color.Tomato AndAlso Array.TrueForAll({1, 2, 3, 4}, Function(c) IsNumeric(dgvnn.Rows(yidx).Cells(c).Value)) Then
             ec = CDbl(dgvnn.Rows(yidx).Cells(1).Value)
             gos = CDbl(dgvnn.Rows(yidx).Cells(2).Value)
             ts = CDbl(dgvnn.Rows(yidx).Cells(3).Value)
@@ -304,14 +304,18 @@ Public Class FormEditState
         Me.Label2.Hide()
 
         For i As Integer = 0 To dgvnn.RowCount - 1
-            ec = CDbl(dgvnn.Rows(i).Cells(1).Value)
-            gos = CDbl(dgvnn.Rows(i).Cells(2).Value)
-            ts = CDbl(dgvnn.Rows(i).Cells(3).Value)
-            gdp = CDbl(dgvnn.Rows(i).Cells(4).Value)
+            ' A row with a cell that is not a number, employment included, is flagged.
+            Dim numeric As Boolean = Array.TrueForAll({0, 1, 2, 3, 4}, Function(c) IsNumeric(dgvnn.Rows(i).Cells(c).Value))
+            If numeric Then
+                ec = CDbl(dgvnn.Rows(i).Cells(1).Value)
+                gos = CDbl(dgvnn.Rows(i).Cells(2).Value)
+                ts = CDbl(dgvnn.Rows(i).Cells(3).Value)
+                gdp = CDbl(dgvnn.Rows(i).Cells(4).Value)
+            End If
             dgvnn.Rows(i).DefaultCellStyle.BackColor = edit_color  ' reset color
             ' Employment, column 0, is not part of the balance; only columns 1 to 3 must add up to
             ' column 4.
-            If Math.Abs(ec + gos + ts - gdp) > 1.0 Then
+            If Not numeric OrElse Math.Abs(ec + gos + ts - gdp) > 1.0 Then
                 Me.Label2.Show()
                 dgvnn.Rows(i).Cells(1).Style.BackColor = Color.Tomato
                 dgvnn.Rows(i).Cells(2).Style.BackColor = Color.Tomato

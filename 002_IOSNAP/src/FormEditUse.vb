@@ -358,6 +358,8 @@ Public Class FormEditUse
 
         Dim colidx As Integer = e.ColumnIndex
         Dim rowidx As Integer = e.RowIndex
+        ' A row header click reports column -1, which is no industry.
+        If colidx < 0 Then Exit Sub
 
         If isEdited = False Then
 
@@ -406,11 +408,10 @@ Public Class FormEditUse
 
             End If
 
-            ' The comparison is against the stored table value, not the previous cell text, so
-            ' typing the displayed rounded value counts as an edit when the stored value has more
-            ' decimals (12.35 against 12.3456). Once set, isEdited stays True until Balance or
-            ' Reset.
-            If tmp <> currentvalue Then
+            ' The comparison is against the stored table value as the grid shows it, to two
+            ' decimals, so leaving 12.35 as it was (stored 12.3456) is no edit. Once set, isEdited
+            ' stays True until Balance or Reset.
+            If tmpvalueORg <> Decimal.Round(CDec(currentvalue), 2).ToString("f2") Then
 
                 freezeDisp(False)
                 isEdited = True
@@ -486,12 +487,16 @@ Public Class FormEditUse
 
         Dim tmpvalue As Decimal
         For i As Integer = 0 To rows - 1
-            ' A cell that does not parse is rewritten with the stored Use value, so the grid and
-            ' the returned sum agree.
+            ' A cell that does not parse is rewritten with the stored Use, VA or final demand
+            ' value, so the grid and the returned sum agree.
             If Not Double.TryParse(CStr(dgvnn.Rows(i).Cells(cx).Value), cellval) Then
                 Try
-                    If cx < bdat.Use.NoCols Then
+                    If cx >= bdat.Use.NoCols Then
+                        tmpvalue = CDec(bdat.FinDem(i, cx - bdat.Use.NoCols))
+                    ElseIf i < bdat.Use.NoRows Then
                         tmpvalue = CDec(bdat.Use(i, cx))
+                    Else
+                        tmpvalue = CDec(bdat.NTables.VA(i - bdat.Use.NoRows, cx))
                     End If
                 Catch ex As Exception
                     MsgBox(ex.Message & "  >" & CStr(i))
@@ -534,21 +539,22 @@ Public Class FormEditUse
         Next
 
         '' The common multiplier between the original MAKE and its transformation
+        ' An industry whose column summed to zero has no multiplier; its Make row and employment
+        ' stay as they are.
 
-
-        delta = colsum / colsumbefore
+        delta = If(colsumbefore <> 0, colsum / colsumbefore, 1.0)
 
         Try
             ''Retrieve values from curent Use matrix
             For i As Integer = 0 To bdat.Use.NoRows - 1
                 For j As Integer = 0 To bdat.Use.NoCols - 1
-                    m(i, j) = CDbl(dgvnn.Rows(i).Cells(j).Value)
+                    m(i, j) = If(j = cj, CDbl(dgvnn.Rows(i).Cells(j).Value), bdat.Use(i, j))
                 Next
             Next
 
             For i As Integer = 0 To bdat.NTables.VA.NoRows - 1
                 For j As Integer = 0 To bdat.Use.NoCols - 1
-                    n(i, j) = CDbl(dgvnn.Rows(bdat.Use.NoRows + i).Cells(j).Value)
+                    n(i, j) = If(j = cj, CDbl(dgvnn.Rows(bdat.Use.NoRows + i).Cells(j).Value), bdat.NTables.VA(i, j))
                 Next
             Next
 
@@ -559,8 +565,7 @@ Public Class FormEditUse
             Next
             bdat.NTables.SetMake(bdat.NTables.Make)
 
-            ' Use and VA are replaced from the grid text for every column, not only column cj, so
-            ' all cells come back rounded to two decimals, the precision the grid shows.
+            ' Only column cj comes from the grid text; the other columns keep their stored values.
             bdat.Use = m
             ''Transfer VA
             bdat.NTables.VA = n
@@ -609,9 +614,9 @@ Public Class FormEditUse
 
     End Sub
     Private Sub TextBox_keyPress(sender As Object, e As KeyPressEventArgs)
-        ' Only digits and "." get through; every other character, including "-", is swallowed, so
-        ' negative entries can't be typed.
-        If Not IsNumeric(CChar(e.KeyChar)) And CChar(e.KeyChar) <> ed_field Then
+        ' Only digits, "." and control keys such as Backspace get through; every other character,
+        ' including "-", is swallowed, so negative entries can't be typed.
+        If Not IsNumeric(CChar(e.KeyChar)) And CChar(e.KeyChar) <> ed_field And Not Char.IsControl(e.KeyChar) Then
             e.Handled = True
         End If
     End Sub
@@ -620,6 +625,8 @@ Public Class FormEditUse
         Dim tx As TextBox
         ' Columns.Add(name, text) creates text box columns, so the editing control is a TextBox.
         tx = CType(e.Control, TextBox)
+        ' The grid reuses its text box, so the handler is attached once.
+        RemoveHandler tx.KeyPress, AddressOf TextBox_keyPress
         AddHandler tx.KeyPress, AddressOf TextBox_keyPress
     End Sub
 

@@ -58,10 +58,11 @@ Public Class RegionalData
     Function Clone() As Object Implements ICloneable.Clone
         Dim myClone As New RegionalData
         ' The names array is shared with the original, while each region's data is taken through
-        ' its own Clone.
+        ' its own Clone. The name list that addState extends is filled too.
         myClone.States = Me.States
         myClone.isize = Me.isize
         For Each stt As String In States
+            myClone.stnames.Add(stt)
             Dim stdt As New StateData(stt, myClone.isize)
             stdt = GetState(stt).Clone
             myClone.StateDt.Add(stdt)

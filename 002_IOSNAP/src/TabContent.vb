@@ -67,12 +67,13 @@ Imports Matrix_Lib
         DataVersion = "1.0.2012.1"
     End Sub
     Public Sub SetRegionalizationStatus(ByVal v As Boolean)
-        ' Static locals in an instance method keep one value per instance, so after any call with
-        ' True every later call writes Yes, even with False. Clone does not copy this value, so a
-        ' clone starts again from No.
+        ' Static locals in an instance method keep one value per instance. Clone does not copy
+        ' this value, so a clone starts again from No.
         Static regionalized As String = NO
         If v = True Then
             regionalized = YES
+        Else
+            regionalized = NO
         End If
         dataregionalized = regionalized
     End Sub

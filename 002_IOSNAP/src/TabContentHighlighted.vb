@@ -221,9 +221,10 @@ Public Class TabContentHighlighted
 
             'total column
             r = dgvnn.Columns.Count
-            ' This column misses the width and sort loop, so it keeps the grid's default width and
-            ' sort mode.
+            ' This column misses the width and sort loop, so it keeps the grid's default width; a
+            ' table that is not sortable does not sort on it either.
             Dim c As Integer = dgvnn.Columns.Add("RowSum", "Row Sum")
+            If Not dispdat.isSortable Then dgvnn.Columns(c).SortMode = Windows.Forms.DataGridViewColumnSortMode.NotSortable
             dgvnn.Columns(c).DefaultCellStyle.BackColor = Drawing.Color.LightGray
             ' Each row total includes that row's extra columns. For example, base values 4 and 6
             ' plus an extra 2 give 12.

@@ -37,10 +37,12 @@ Public Class ViewOptions
     End Property
 
     Public Function Clone() As Object Implements ICloneable.Clone
-        ' The copy takes only these three fields; the format bases and decimalsCoeffForm keep
-        ' their defaults.
         Dim cloned As New ViewOptions
         cloned.decimalsGenForm = Me.decimalsGenForm
+        cloned.decimalsCoeffForm = Me.decimalsCoeffForm
+        cloned.GenFormBase = Me.GenFormBase
+        cloned.CoeffFormatBase = Me.CoeffFormatBase
+        cloned.RoundFormatBase = Me.RoundFormatBase
         cloned.fixed = Me.fixed
         cloned.Hide0s = Me.Hide0s
         Return cloned

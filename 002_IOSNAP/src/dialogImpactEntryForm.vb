@@ -143,25 +143,24 @@ Public Class dialogImpactEntryForm
     ''' </summary>
     Private Sub Paste(overwriteSelectiona As Boolean)
         Dim pastedText As String = Clipboard.GetText()
-        ' Splitting on CR leaves the LF at the start of each later line, and the Trim below strips
-        ' it.
-        Dim rows() As String = pastedText.Split(New Char() {vbCr})
+        ' Lines end in CRLF or LF.
+        Dim rows() As String = pastedText.Replace(vbCrLf, vbLf).Split(New Char() {vbLf})
         Dim currentRow As Integer = 0
         Dim currentCol As Integer = 0
         Dim delimiters As String() = {vbCrLf, vbTab, Space(1)}
         Dim rowCount As Integer = rows.Length
 
         For Each r As String In rows
-            ' Text after the last CR is skipped. Spreadsheet copies end with a line break, so this
-            ' final piece is normally empty.
-            If Not currentRow = rowCount - 1 Then
+            ' Text after the last line break is skipped when it is empty, as it is when a
+            ' spreadsheet copy ends with a line break.
+            If Not currentRow = rowCount - 1 OrElse r.Trim <> "" Then
                 Dim col() As String = r.Split(New Char() {vbTab})
                 col(0) = col(0).Trim
                 currentCol = 0
                 For Each cell As String In col
                     'Match cell with grid values, and then set it to the cell's Value
                     If currentCol = 0 And currentRow < (dgv3.RowCount - dgv3.SelectedCells(0).RowIndex) Then
-                        dgv3.Rows(currentRow + dgv3.SelectedCells(0).RowIndex).Cells(currentCol + dgv3.SelectedCells(0).ColumnIndex).Value = cell.Trim(" ")
+                        dgv3.Rows(currentRow + dgv3.SelectedCells(0).RowIndex).Cells(currentCol).Value = cell.Trim(" ")
                     End If
                     currentCol = currentCol + 1
                 Next

@@ -502,43 +502,44 @@ Public Class frmAgg
         If URL.Length > 0 Then
             Try
 
-                Dim sReadFile As New IO.StreamReader(URL)
-                Dim ln As String
+                Using sReadFile As New IO.StreamReader(URL)
+                    Dim ln As String
 
-                While Not (sReadFile.EndOfStream)
-                    ln = sReadFile.ReadLine
-                    ' Lines are tab-separated. The key is the text before the first tab, and a tab
-                    ' must be present on any line longer than two characters.
-                    If ln.Length > 2 Then
-                        Dim st As String = ln.Substring(0, ln.IndexOf(vbTab))
-                        ln = ln.Substring(ln.IndexOf(vbTab) + 1)
-                        ln = ln.TrimEnd({CChar(vbTab), " "c})
+                    While Not (sReadFile.EndOfStream)
+                        ln = sReadFile.ReadLine
+                        ' Lines are tab-separated. The key is the text before the first tab, and a tab
+                        ' must be present on any line longer than two characters.
+                        If ln.Length > 2 Then
+                            Dim st As String = ln.Substring(0, ln.IndexOf(vbTab))
+                            ln = ln.Substring(ln.IndexOf(vbTab) + 1)
+                            ln = ln.TrimEnd({CChar(vbTab), " "c})
 
-                        Select Case st
-                            Case "Agg65"
-                                LoadAgg = True
-                                'data will be based on aggregation stored as Agg65
-                                Agg65 = strArr2Int(ln.Split(vbTab))
-                                For i = 0 To UBound(Agg65)
-                                    Agg65(i) -= 1
-                                Next
-                                'check to see if this is indeed the current aggregation scheme loaded
-                                If Agg65.GetUpperBound(0) <> BEADat.NTables.hdrInd.GetUpperBound(0) Then
-                                    ' Agg65 has already been replaced by the time this mismatch
-                                    ' returns False.
-                                    MsgBox("The loaded aggregation scheme does Not match the current industries")
-                                    LoadAgg = False
-                                    Exit Function
+                            Select Case st
+                                Case "Agg65"
+                                    LoadAgg = True
+                                    'data will be based on aggregation stored as Agg65
+                                    Agg65 = strArr2Int(ln.Split(vbTab))
+                                    For i = 0 To UBound(Agg65)
+                                        Agg65(i) -= 1
+                                    Next
+                                    'check to see if this is indeed the current aggregation scheme loaded
+                                    If Agg65.GetUpperBound(0) <> BEADat.NTables.hdrInd.GetUpperBound(0) Then
+                                        ' Agg65 has already been replaced by the time this mismatch
+                                        ' returns False.
+                                        MsgBox("The loaded aggregation scheme does Not match the current industries")
+                                        LoadAgg = False
+                                        Exit Function
 
-                                End If
-                            Case "hdrInd"
-                                hdrInd = ln.Split(vbTab)
-                            Case "hdrIndAbbr"
-                                hdrIndAbbr = ln.Split(vbTab)
-                        End Select
+                                    End If
+                                Case "hdrInd"
+                                    hdrInd = ln.Split(vbTab)
+                                Case "hdrIndAbbr"
+                                    hdrIndAbbr = ln.Split(vbTab)
+                            End Select
 
-                    End If
-                End While
+                        End If
+                    End While
+                End Using
 
                 ' ReDim Preserve makes a new array, so Agg65 keeps its length while Agg67 gets two
                 ' more entries.
@@ -634,6 +635,8 @@ Public Class frmAgg
                 PopulateFormV2()
             Catch ex As Exception
                 MsgBox("Error while reading aggregation file " & URL & vbCrLf & ex.Message & vbCrLf & ex.ToString)
+            Finally
+                If file_stream IsNot Nothing Then file_stream.Close()
             End Try
         End If
 

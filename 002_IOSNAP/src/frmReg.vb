@@ -57,7 +57,7 @@ Public Class frmReg
                     beaDat.Regionalizer(i) = dgvInd.Rows(i).Cells(j).Value
                 Next i
             Case BEAData.eMethod.Income
-                beaDat.Regionalizer = New Vector(beaDat.N_INDUSTRIES)
+                beaDat.Regionalizer = New Vector(beaDat.N_INDUSTRIES + 1)
                 j = dgvInd.Columns("Employee Compensation").Index
                 For i = 0 To beaDat.N_INDUSTRIES
                     ' Scales g(i) by the entered value over beaDat(i). For example, 30 / 120 * 400
@@ -65,7 +65,7 @@ Public Class frmReg
                     beaDat.Regionalizer(i) = dgvInd.Rows(i).Cells(j).Value / beaDat(i) * beaDat.g(i)
                 Next i
             Case BEAData.eMethod.Employment
-                beaDat.Regionalizer = New Vector(beaDat.N_INDUSTRIES)
+                beaDat.Regionalizer = New Vector(beaDat.N_INDUSTRIES + 1)
                 j = dgvInd.Columns("Employment").Index
                 For i = 0 To beaDat.N_INDUSTRIES
                     beaDat.Regionalizer(i) = dgvInd.Rows(i).Cells(j).Value / beaDat.EmploymentReg(i) * beaDat.g(i)
@@ -142,7 +142,7 @@ Public Class frmReg
                     'All columns
                     For col = 0 To dgvInd.Columns.Count - 1
 
-                        If dgvInd.Rows(row).Cells(col).Value = "" Then
+                        If CStr(dgvInd.Rows(row).Cells(col).Value) = "" Then
                             MsgBox("All values for Scrap and NCI must be provided")
 
                             Return False

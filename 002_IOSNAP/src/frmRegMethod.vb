@@ -479,18 +479,14 @@ Public Class frmRegMethod
                     frmMain.WY_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("WY"))
                 End If
-                ' This name is "Modified " plus the state name, set by cBoxStateSelect. If the
-                ' custom path below is accepted, it is replaced by the trimmed name from the text
-                ' box.
-                bdat.worksum.regby = tboxRegionName.Text
+                ' bdat.worksum.regby and bdat.RegionSelected are set only when the custom path below
+                ' is accepted, so a cancelled entry form or dialog leaves bdat unchanged.
                 ' Under Option Compare Text, this test also matches "fte". The scaling is applied
                 ' once, to the freshly built region.
                 If (bdat.worksum.EmploymentStatus = "FTE") Then
                     regiondat.scaleEmploymentByFTE(bdat.NTables.FTE_Ratio)
                 End If
 
-                bdat.RegionSelected = regiondat
-                regiondat = bdat.RegionSelected
                 isRegionCommitted = True
 
             End If
@@ -838,10 +834,13 @@ Public Class frmRegMethod
 
     ''' <summary>
     ''' Programmatic changes also raise this event, for example setUdefStateSelection selecting the
-    ''' placeholder. cBoxStateSelect can then run with the placeholder as the state name and set
-    ''' isStateRegionCommitted to True.
+    ''' placeholder, or the placeholder's removal leaving no selection: then no state is committed.
     ''' </summary>
     Private Sub comboBoxStateSelection_SelectedIndexChanged(sender As Object, e As EventArgs) Handles comboBoxStateSelection.SelectedIndexChanged
+        If comboBoxStateSelection.SelectedIndex < 0 OrElse comboBoxStateSelection.SelectedItem = PSelect Then
+            isStateRegionCommitted = False
+            Exit Sub
+        End If
 
         'On state combo selection event
         cBoxStateSelect()

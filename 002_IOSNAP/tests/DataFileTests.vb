@@ -15,6 +15,10 @@ Public Class DataFileTests
         Assert.Equal("Scrap", b.hdrComm(7))
         Assert.Equal("Noncomparable imports", b.hdrComm(8))
         Assert.Equal(51, b.RegStateData.getNumberOfStates)
+        ' A region added to a copy joins the names the copy had.
+        Dim copy As RegionalData = b.RegStateData.Clone
+        copy.addState("Region", copy.GetState("TX"))
+        Assert.Equal(52, copy.getStatesNames.Length)
         ' Scrap is the Make table's second last column, by industry.
         Assert.Equal(4.0, b.NTables.Scrap(0, 0), 6)
         ' Each commodity balances: output + imports = intermediate use + final demand.

@@ -7,6 +7,33 @@ Public Class EditTests
         Return Math.Abs(b.Use.RowSum()(c) + b.FinDem.RowSum()(c) - q(c) - b.Import(0, c)) < 0.001
     End Function
 
+    ''' <summary>
+    ''' Raises a grid event as a user's key or end of edit would.
+    ''' </summary>
+    Private Shared Sub Raise(ByVal target As Control, ByVal name As String, ByVal e As EventArgs)
+        target.GetType.GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, {e})
+    End Sub
+
+    ''' <summary>
+    ''' A click on a header: the grid reports index -1 to the form's click handler (Mono's grid
+    ''' raises no such event).
+    ''' </summary>
+    Private Shared Sub HeaderClick(ByVal f As Form, ByVal grid As DataGridView, ByVal col As Integer, ByVal row As Integer)
+        f.GetType.GetMethod("dgv3_CellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {grid, New DataGridViewCellEventArgs(col, row)})
+    End Sub
+
+    ''' <summary>
+    ''' Types k into the editing box of the current cell; True when the form lets it through.
+    ''' </summary>
+    Private Shared Function KeyPasses(ByVal g As DataGridView, ByVal k As Char) As Boolean
+        g.BeginEdit(True)
+        Dim e As New KeyPressEventArgs(k)
+        Raise(g.EditingControl, "OnKeyPress", e)
+        g.CancelEdit()
+        g.EndEdit()
+        Return Not e.Handled
+    End Function
+
     <Fact>
     Public Sub MakeEditScalesTheIndustryOnceAndRebalances()
         Dim b As BEAData = Demo.Load()
@@ -21,6 +48,28 @@ Public Class EditTests
         Assert.Equal(jobs * 1.25, b.NTables.Employment_JOBS(0), 6)
         Assert.Equal(fte * 1.25, b.NTables.Employment_FTE(0), 6)
         Assert.True(Balanced(b, 0))
+        ' While the edit is pending, a header click (index -1) changes nothing.
+        f.dgvnn(1, 0).Value = "5.00"
+        Raise(f.dgvnn, "OnCellEndEdit", New DataGridViewCellEventArgs(1, 0))
+        HeaderClick(f, f.dgvnn, -1, 2)
+        HeaderClick(f, f.dgvnn, 1, -1)
+        Assert.Equal(0, f.headersListBox.SelectedIndex)
+    End Sub
+
+    <Fact>
+    Public Sub MakeEditOfAnIndustryWithNoOutputKeepsItsFigures()
+        Dim b As BEAData = Demo.Load()
+        For j As Integer = 0 To b.NTables.Make.NoCols - 1
+            b.NTables.Make(2, j) = 0
+        Next
+        Dim jobs = b.NTables.Employment_JOBS(2)
+        Dim f As New FormEditMake(b)
+        f.Show()
+        f.headersListBox.SelectedIndex = 2
+        f.dgvnn(2, 2).Value = "10.00"
+        f.ProceedButton.PerformClick()
+        Assert.Equal(10.0, b.NTables.Make(2, 2), 6)
+        Assert.Equal(jobs, b.NTables.Employment_JOBS(2))
     End Sub
 
     <Fact>
@@ -53,6 +102,47 @@ Public Class EditTests
         Assert.Equal(make30 * delta, b.NTables.Make(3, 3), 2)
         Assert.Equal(jobs * delta, b.NTables.Employment_JOBS(3), 2)
         Assert.True(Balanced(b, 0))
+        f.dgvnn.CurrentCell = f.dgvnn(3, 0)
+        Assert.True(KeyPasses(f.dgvnn, ChrW(8)))
+    End Sub
+
+    <Fact>
+    Public Sub UseEditChecksWhatTheGridShows()
+        Dim b As BEAData = Demo.Load()
+        b.Use(0, 0) = 12.3456
+        Dim f As New FormEditUse(b)
+        f.Show()
+        ' A row header click is no industry.
+        HeaderClick(f, f.dgvnn, -1, 1)
+        Assert.Equal(0, f.headersListBox.SelectedIndex)
+        ' Leaving a cell as shown is no edit.
+        Raise(f.dgvnn, "OnCellEndEdit", New DataGridViewCellEventArgs(0, 0))
+        Assert.True(f.headersListBox.Enabled)
+        ' A cleared value-added cell takes its stored value back.
+        f.dgvnn(0, 1).Value = "1.00"
+        Raise(f.dgvnn, "OnCellEndEdit", New DataGridViewCellEventArgs(0, 1))
+        Dim va = b.Use.NoRows
+        f.dgvnn(0, va).Value = ""
+        Modal.WhileModal(Sub(box) box.Close(), Sub() Raise(f.dgvnn, "OnCellEndEdit", New DataGridViewCellEventArgs(0, va)))
+        Assert.Equal(b.NTables.VA(0, 0).ToString("f2"), f.dgvnn(0, va).Value)
+    End Sub
+
+    <Fact>
+    Public Sub UseEditOfAnIndustryWithNoInputsKeepsItsMakeRow()
+        Dim b As BEAData = Demo.Load()
+        For i As Integer = 0 To b.Use.NoRows - 1
+            b.Use(i, 2) = 0
+        Next
+        For i As Integer = 0 To b.NTables.VA.NoRows - 1
+            b.NTables.VA(i, 2) = 0
+        Next
+        Dim make22 = b.NTables.Make(2, 2)
+        Dim f As New FormEditUse(b)
+        f.Show()
+        f.headersListBox.SelectedIndex = 2
+        f.dgvnn(2, 0).Value = "10.00"
+        f.ProceedButton.PerformClick()
+        Assert.Equal(make22, b.NTables.Make(2, 2))
     End Sub
 
     <Fact>
@@ -70,6 +160,10 @@ Public Class EditTests
         f.ButtonOK.PerformClick()
         Assert.Equal(y00 + 100, b.FinDem(0, 0), 6)
         Assert.Equal(m0 + 100, b.Import(0, 0), 6)
+        ' Backspace and the minus sign can be typed.
+        Assert.True(KeyPasses(f.dgvnn, ChrW(8)))
+        Assert.True(KeyPasses(f.dgvnn, "-"c))
+        Assert.False(KeyPasses(f.dgvnn, "x"c))
     End Sub
 
     <Fact>
@@ -81,6 +175,20 @@ Public Class EditTests
         f.dgvnn(4, 1).Value = (gdp + 50).ToString("f2")
         f.Button2.PerformClick()
         Assert.False(f.isChangeApproved)
+        ' Text that is not a number leaves the row flagged and the check refusing.
+        f.dgvnn(2, 1).Value = "abc"
+        Raise(f.dgvnn, "OnCellEndEdit", New DataGridViewCellEventArgs(2, 1))
+        f.Button2.PerformClick()
+        Assert.False(f.isChangeApproved)
+        ' So does employment, which is no part of the balance.
+        f = New FormEditState(b, "TX", "Texas")
+        f.Show()
+        f.dgvnn(0, 1).Value = "abc"
+        Modal.WhileModal(Sub(box) box.DialogResult = DialogResult.Yes, Sub() f.Button2.PerformClick())
+        Assert.False(f.isChangeApproved)
+        f = New FormEditState(b, "TX", "Texas")
+        f.Show()
+        f.dgvnn(4, 1).Value = (gdp + 50).ToString("f2")
         ' Balanced again (GOS takes the 50): the confirmation box is answered Yes.
         f.dgvnn(2, 1).Value = (CDbl(f.dgvnn(2, 1).Value) + 50).ToString("f2")
         Modal.WhileModal(Sub(box) box.DialogResult = DialogResult.Yes, Sub() f.Button2.PerformClick())

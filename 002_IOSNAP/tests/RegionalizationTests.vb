@@ -71,6 +71,15 @@ Public Class RegionalizationTests
     <Fact>
     Public Sub UserDefinedRegionTakesTheEnteredValues()
         Dim f As frmMain = Demo.MainWindow()
+        ' Cancelled in the data entry form, then in the dialog: nothing is chosen.
+        Dim c As New frmRegMethod With {.bdat = f.bdat, .worksum = f.bdat.worksum}
+        c.Show()
+        c.rbUserDefMain.Checked = True
+        c.comboBoxStateSelection.SelectedItem = "Texas"
+        c.tboxRegionName.Text = "My region"
+        Modal.WhileModal(Sub(box) CType(box, RegionalDataEntryForm).cmdCancel.PerformClick(), Sub() c.cmdOk.PerformClick())
+        c.cmdCancel.PerformClick()
+        Assert.Null(f.bdat.RegionSelected)
         Choose(f, Sub(r)
                       r.rbUserDefMain.Checked = True
                       r.comboBoxStateSelection.SelectedItem = "Texas"
@@ -130,12 +139,27 @@ Public Class RegionalizationTests
         f.ApplyRegion()
         Dim before = f.bdat.SupplyPercent.Clone
         f.EditCrosshauling = True
+        Dim ratio2 As Double, pasted As Double
         Modal.WhileModal(Sub(box)
                             Dim x As FormEditCrosshauling = box
                             x.dgv3(0, 1).Value = "0.9"
                             Assert.Equal(0.9 * x.data.BaseTable(1, 2), x.data.BaseTable(1, 1), 6)
+                            ' Text that is not a number is refused with a message and rolled back.
+                            ratio2 = x.data.BaseTable(2, 0)
+                            Modal.WhileModal(Sub(m) m.Close(), Sub() x.dgv3(0, 2).Value = "abc")
+                            ratio2 -= x.data.BaseTable(2, 0)
+                            ' So is a pasted header; a single value pasted with a locked cell
+                            ' selected goes to column 0.
+                            x.dgv3.CurrentCell = x.dgv3(1, 3)
+                            Clipboard.SetText("Ratio" & vbCrLf & "0.5" & vbCrLf)
+                            Modal.WhileModal(Sub(m) m.Close(), Sub() x.Button1.PerformClick())
+                            Clipboard.SetText("0.5")
+                            x.Button1.PerformClick()
+                            pasted = x.data.BaseTable(3, 0)
                             x.OK_Button.PerformClick()
                         End Sub, Sub() f.ApplyRegion())
+        Assert.Equal(0.0, ratio2)
+        Assert.Equal(0.5, pasted)
         f.EditCrosshauling = False
         Assert.Equal(0.9, f.bdat.CrossHauling(1))
         Assert.True(f.bdat.SupplyPercent(1) < before(1))
