@@ -305,7 +305,8 @@ Public Class FormEditState
 
         For i As Integer = 0 To dgvnn.RowCount - 1
             ' A row with a cell that is not a number, employment included, is flagged.
-            Dim numeric As Boolean = Array.TrueForAll({0, 1, 2, 3, 4}, Function(c) IsNumeric(dgvnn.Rows(i).Cells(c).Value))
+            Dim row As DataGridViewRow = dgvnn.Rows(i)
+            Dim numeric As Boolean = Array.TrueForAll({0, 1, 2, 3, 4}, Function(c) IsNumeric(row.Cells(c).Value))
             If numeric Then
                 ec = CDbl(dgvnn.Rows(i).Cells(1).Value)
                 gos = CDbl(dgvnn.Rows(i).Cells(2).Value)
