@@ -67,15 +67,7 @@ Imports Matrix_Lib
         DataVersion = "1.0.2012.1"
     End Sub
     Public Sub SetRegionalizationStatus(ByVal v As Boolean)
-        ' Static locals in an instance method keep one value per instance. Clone does not copy
-        ' this value, so a clone starts again from No.
-        Static regionalized As String = NO
-        If v = True Then
-            regionalized = YES
-        Else
-            regionalized = NO
-        End If
-        dataregionalized = regionalized
+        dataregionalized = If(v, YES, NO)
     End Sub
     Sub New()
         Me.InitSetup()
