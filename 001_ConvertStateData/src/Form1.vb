@@ -18,7 +18,6 @@ Public Class Form1
 
             ' Initialize
             Dim fname As String = ""
-            Dim fexists As Boolean = True
 
             Dim o As OpenFileDialog = New OpenFileDialog()
             o.Title = "Enter Filename to Load Workspace"
@@ -86,8 +85,6 @@ Public Class Form1
             ' Overwrites an existing file. Using closes and flushes the writer even if writing
             ' throws.
             Using writer As New System.IO.StreamWriter(ftext)
-
-                Dim str As String = rtb.Text
 
                 ' Write input from RichTextBox to file on Disk
                 writer.Write(rtb.Text)

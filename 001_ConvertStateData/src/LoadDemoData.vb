@@ -330,9 +330,6 @@ Public Class LoadDemoData
                 ' 20 are never read.
                 command.SelectCommand.CommandText = "SELECT  * FROM [" + sStatename + "$C13:C13]"
                 command.Fill(ddt)
-                Dim DblValsC13_13 As Double() = DT1Dbl(ddt)
-                ' Both arrays here come from the same one-cell table; only DblValsTotEC1 is
-                ' written below.
                 Dim DblValsTotEC1 As Double() = DT1Dbl(ddt)
                 ddt.Dispose()
 
@@ -349,7 +346,6 @@ Public Class LoadDemoData
                 ddt = New DataTable
                 command.SelectCommand.CommandText = "SELECT  * FROM [" + sStatename + "$D13:D13]"
                 command.Fill(ddt)
-                Dim DblValsD13_13 As Double() = DT1Dbl(ddt)
                 Dim DblValsTotEC1Ad As Double() = DT1Dbl(ddt)
                 ddt.Dispose()
 
@@ -366,7 +362,6 @@ Public Class LoadDemoData
                 ddt = New DataTable
                 command.SelectCommand.CommandText = "SELECT  * FROM [" + sStatename + "$E13:E13]"
                 command.Fill(ddt)
-                Dim DblValsE13_13 As Double() = DT1Dbl(ddt)
                 Dim DblValsTotEGESL As Double() = DT1Dbl(ddt)
                 ddt.Dispose()
 
@@ -383,7 +378,6 @@ Public Class LoadDemoData
                 ddt = New DataTable
                 command.SelectCommand.CommandText = "SELECT  * FROM [" + sStatename + "$F13:F13]"
                 command.Fill(ddt)
-                Dim DblValsF13_13 As Double() = DT1Dbl(ddt)
                 Dim DblValsTotEESL As Double() = DT1Dbl(ddt)
                 ddt.Dispose()
 
@@ -400,7 +394,6 @@ Public Class LoadDemoData
                 ddt = New DataTable
                 command.SelectCommand.CommandText = "SELECT  * FROM [" + sStatename + "$G13:G13]"
                 command.Fill(ddt)
-                Dim DblValsG13_13 As Double() = DT1Dbl(ddt)
                 Dim DblValsTotNB As Double() = DT1Dbl(ddt)
                 ddt.Dispose()
 
@@ -417,7 +410,6 @@ Public Class LoadDemoData
                 ddt = New DataTable
                 command.SelectCommand.CommandText = "SELECT  * FROM [" + sStatename + "$M13:M13]"
                 command.Fill(ddt)
-                Dim DblValsM13_13 As Double() = DT1Dbl(ddt)
                 Dim DblValsTotNB_Ad As Double() = DT1Dbl(ddt)
                 ddt.Dispose()
 
@@ -434,7 +426,6 @@ Public Class LoadDemoData
                 ddt = New DataTable
                 command.SelectCommand.CommandText = "SELECT  * FROM [" + sStatename + "$L13:L13]"
                 command.Fill(ddt)
-                Dim DblValsL13_13 As Double() = DT1Dbl(ddt)
                 Dim DblValsTotNT As Double() = DT1Dbl(ddt)
                 ddt.Dispose()
 
@@ -451,7 +442,6 @@ Public Class LoadDemoData
                 ddt = New DataTable
                 command.SelectCommand.CommandText = "SELECT  * FROM [" + sStatename + "$K13:K13]"
                 command.Fill(ddt)
-                Dim DblValsK13_13 As Double() = DT1Dbl(ddt)
                 Dim DblValsTotNT_Ad As Double() = DT1Dbl(ddt)
                 ddt.Dispose()
 
@@ -468,7 +458,6 @@ Public Class LoadDemoData
                 ddt = New DataTable
                 command.SelectCommand.CommandText = "SELECT  * FROM [" + sStatename + "$J13:J13]"
                 command.Fill(ddt)
-                Dim DblValsJ13_13 As Double() = DT1Dbl(ddt)
                 Dim DblValsTotNGE As Double() = DT1Dbl(ddt)
                 ddt.Dispose()
 
@@ -485,14 +474,12 @@ Public Class LoadDemoData
                 ddt = New DataTable
                 command.SelectCommand.CommandText = "SELECT  * FROM [" + sStatename + "$I13:I13]"
                 command.Fill(ddt)
-                Dim DblValsI13_13 As Double() = DT1Dbl(ddt)
                 Dim DblValsTotNGE_Ad As Double() = DT1Dbl(ddt)
                 ddt.Dispose()
 
                 ddt = New DataTable
                 command.SelectCommand.CommandText = "SELECT  * FROM [" + sStatename + "$B21:B21]"
                 command.Fill(ddt)
-                Dim DblValsB21_21 As Double() = DT1Dbl(ddt)
                 ' B21 to B24 are one cell each, and only element 0 of each array is written.
                 Dim DblValsStPersonalIncome As Double() = DT1Dbl(ddt)
                 ddt.Dispose()
@@ -500,21 +487,18 @@ Public Class LoadDemoData
                 ddt = New DataTable
                 command.SelectCommand.CommandText = "SELECT  * FROM [" + sStatename + "$B22:B22]"
                 command.Fill(ddt)
-                Dim DblValsB22_22 As Double() = DT1Dbl(ddt)
                 Dim DblValsStTotDispos As Double() = DT1Dbl(ddt)
                 ddt.Dispose()
 
                 ddt = New DataTable
                 command.SelectCommand.CommandText = "SELECT  * FROM [" + sStatename + "$B23:B23]"
                 command.Fill(ddt)
-                Dim DblValsB23_23 As Double() = DT1Dbl(ddt)
                 Dim DblValsStTotFedExp As Double() = DT1Dbl(ddt)
                 ddt.Dispose()
 
                 ddt = New DataTable
                 command.SelectCommand.CommandText = "SELECT  * FROM [" + sStatename + "$B24:B24]"
                 command.Fill(ddt)
-                Dim DblValsB24_24 As Double() = DT1Dbl(ddt)
                 Dim DblValsStTotSLExp As Double() = DT1Dbl(ddt)
                 ddt.Dispose()
 

@@ -301,13 +301,11 @@ Module LoadRegionalData
                 dt = New DataTable
                 sqlCmd.SelectCommand.CommandText = "SELECT  * FROM [" & stateCode & "$C72:C72]"
                 sqlCmd.Fill(dt)
-                Dim dat3() As Double = DT1Dbl(dt)
                 Dim dat4() As Double = DT1Dbl(dt)
                 dt.Dispose()
                 dt = New DataTable
                 sqlCmd.SelectCommand.CommandText = "SELECT  * FROM [" & stateCode & "$C75:C76]"
                 sqlCmd.Fill(dt)
-                Dim dat5() As Double = DT1Dbl(dt)
                 Dim dat6() As Double = DT1Dbl(dt)
                 dt.Dispose()
                 dt = New DataTable
@@ -325,13 +323,11 @@ Module LoadRegionalData
                 dt = New DataTable
                 sqlCmd.SelectCommand.CommandText = "SELECT  * FROM [" & stateCode & "$D72:D72]"
                 sqlCmd.Fill(dt)
-                Dim dat9() As Double = DT1Dbl(dt)
                 Dim dat10() As Double = DT1Dbl(dt)
                 dt.Dispose()
                 dt = New DataTable
                 sqlCmd.SelectCommand.CommandText = "SELECT  * FROM [" & stateCode & "$D75:D76]"
                 sqlCmd.Fill(dt)
-                Dim dat11() As Double = DT1Dbl(dt)
                 Dim dat12() As Double = DT1Dbl(dt)
                 dt.Dispose()
                 dt = New DataTable
@@ -349,13 +345,11 @@ Module LoadRegionalData
                 dt = New DataTable
                 sqlCmd.SelectCommand.CommandText = "SELECT  * FROM [" & stateCode & "$E72:E72]"
                 sqlCmd.Fill(dt)
-                Dim dat15() As Double = DT1Dbl(dt)
                 Dim dat16() As Double = DT1Dbl(dt)
                 dt.Dispose()
                 dt = New DataTable
                 sqlCmd.SelectCommand.CommandText = "SELECT  * FROM [" & stateCode & "$E75:E76]"
                 sqlCmd.Fill(dt)
-                Dim dat17() As Double = DT1Dbl(dt)
                 Dim dat18() As Double = DT1Dbl(dt)
                 dt.Dispose()
                 dt = New DataTable
@@ -373,13 +367,11 @@ Module LoadRegionalData
                 dt = New DataTable
                 sqlCmd.SelectCommand.CommandText = "SELECT  * FROM [" & stateCode & "$F72:F72]"
                 sqlCmd.Fill(dt)
-                Dim dat21() As Double = DT1Dbl(dt)
                 Dim dat22() As Double = DT1Dbl(dt)
                 dt.Dispose()
                 dt = New DataTable
                 sqlCmd.SelectCommand.CommandText = "SELECT  * FROM [" & stateCode & "$F75:F76]"
                 sqlCmd.Fill(dt)
-                Dim dat23() As Double = DT1Dbl(dt)
                 Dim dat24() As Double = DT1Dbl(dt)
                 dt.Dispose()
                 dt = New DataTable
@@ -397,13 +389,11 @@ Module LoadRegionalData
                 dt = New DataTable
                 sqlCmd.SelectCommand.CommandText = "SELECT  * FROM [" & stateCode & "$G72:G72]"
                 sqlCmd.Fill(dt)
-                Dim dat27() As Double = DT1Dbl(dt)
                 Dim dat28() As Double = DT1Dbl(dt)
                 dt.Dispose()
                 dt = New DataTable
                 sqlCmd.SelectCommand.CommandText = "SELECT  * FROM [" & stateCode & "$G75:G76]"
                 sqlCmd.Fill(dt)
-                Dim dat29() As Double = DT1Dbl(dt)
                 Dim dat30() As Double = DT1Dbl(dt)
                 dt.Dispose()
                 dt = New DataTable
@@ -422,13 +412,11 @@ Module LoadRegionalData
                 dt = New DataTable
                 sqlCmd.SelectCommand.CommandText = "SELECT  * FROM [" & stateCode & "$M72:M72]"
                 sqlCmd.Fill(dt)
-                Dim dat33() As Double = DT1Dbl(dt)
                 Dim dat34() As Double = DT1Dbl(dt)
                 dt.Dispose()
                 dt = New DataTable
                 sqlCmd.SelectCommand.CommandText = "SELECT  * FROM [" & stateCode & "$M75:M76]"
                 sqlCmd.Fill(dt)
-                Dim dat35() As Double = DT1Dbl(dt)
                 Dim dat36() As Double = DT1Dbl(dt)
                 dt.Dispose()
                 dt = New DataTable
@@ -446,13 +434,11 @@ Module LoadRegionalData
                 dt = New DataTable
                 sqlCmd.SelectCommand.CommandText = "SELECT  * FROM [" & stateCode & "$L72:L72]"
                 sqlCmd.Fill(dt)
-                Dim dat39() As Double = DT1Dbl(dt)
                 Dim dat40() As Double = DT1Dbl(dt)
                 dt.Dispose()
                 dt = New DataTable
                 sqlCmd.SelectCommand.CommandText = "SELECT  * FROM [" & stateCode & "$L75:L76]"
                 sqlCmd.Fill(dt)
-                Dim dat41() As Double = DT1Dbl(dt)
                 Dim dat42() As Double = DT1Dbl(dt)
                 dt.Dispose()
                 dt = New DataTable
@@ -470,13 +456,11 @@ Module LoadRegionalData
                 dt = New DataTable
                 sqlCmd.SelectCommand.CommandText = "SELECT  * FROM [" & stateCode & "$K72:K72]"
                 sqlCmd.Fill(dt)
-                Dim dat45() As Double = DT1Dbl(dt)
                 Dim dat46() As Double = DT1Dbl(dt)
                 dt.Dispose()
                 dt = New DataTable
                 sqlCmd.SelectCommand.CommandText = "SELECT  * FROM [" & stateCode & "$K75:K76]"
                 sqlCmd.Fill(dt)
-                Dim dat47() As Double = DT1Dbl(dt)
                 Dim dat48() As Double = DT1Dbl(dt)
                 dt.Dispose()
                 dt = New DataTable
@@ -494,13 +478,11 @@ Module LoadRegionalData
                 dt = New DataTable
                 sqlCmd.SelectCommand.CommandText = "SELECT  * FROM [" & stateCode & "$J72:J72]"
                 sqlCmd.Fill(dt)
-                Dim dat51() As Double = DT1Dbl(dt)
                 Dim dat52() As Double = DT1Dbl(dt)
                 dt.Dispose()
                 dt = New DataTable
                 sqlCmd.SelectCommand.CommandText = "SELECT  * FROM [" & stateCode & "$J75:J76]"
                 sqlCmd.Fill(dt)
-                Dim dat53() As Double = DT1Dbl(dt)
                 Dim dat54() As Double = DT1Dbl(dt)
                 dt.Dispose()
                 dt = New DataTable
@@ -518,13 +500,11 @@ Module LoadRegionalData
                 dt = New DataTable
                 sqlCmd.SelectCommand.CommandText = "SELECT  * FROM [" & stateCode & "$I72:I72]"
                 sqlCmd.Fill(dt)
-                Dim dat57() As Double = DT1Dbl(dt)
                 Dim dat58() As Double = DT1Dbl(dt)
                 dt.Dispose()
                 dt = New DataTable
                 sqlCmd.SelectCommand.CommandText = "SELECT  * FROM [" & stateCode & "$I75:I76]"
                 sqlCmd.Fill(dt)
-                Dim dat59() As Double = DT1Dbl(dt)
                 Dim dat60() As Double = DT1Dbl(dt)
                 dt.Dispose()
                 dt = New DataTable
@@ -532,25 +512,21 @@ Module LoadRegionalData
                 'Read State National Data reladed to state Total
                 sqlCmd.SelectCommand.CommandText = "SELECT  * FROM [" & stateCode & "$B78:B78]"
                 sqlCmd.Fill(dt)
-                Dim dat61a() As Double = DT1Dbl(dt)
                 Dim dat61() As Double = DT1Dbl(dt)
                 dt.Dispose()
                 dt = New DataTable
                 sqlCmd.SelectCommand.CommandText = "SELECT  * FROM [" & stateCode & "$B79:B79]"
                 sqlCmd.Fill(dt)
-                Dim dat62a() As Double = DT1Dbl(dt)
                 Dim dat62() As Double = DT1Dbl(dt)
                 dt.Dispose()
                 dt = New DataTable
                 sqlCmd.SelectCommand.CommandText = "SELECT  * FROM [" & stateCode & "$B80:B80]"
                 sqlCmd.Fill(dt)
-                Dim dat63a() As Double = DT1Dbl(dt)
                 Dim dat63() As Double = DT1Dbl(dt)
                 dt.Dispose()
                 dt = New DataTable
                 sqlCmd.SelectCommand.CommandText = "SELECT  * FROM [" & stateCode & "$B81:B81]"
                 sqlCmd.Fill(dt)
-                Dim dat64a() As Double = DT1Dbl(dt)
                 Dim dat64() As Double = DT1Dbl(dt)
                 dt.Dispose()
                 dt = New DataTable
