@@ -146,17 +146,17 @@ namespace Matrix_Lib
 
             ub1 = Vect.GetUpperBound(0) + 1;
 
-            double[] tempMatrix = new double[ub1];
+            double[] tempVect = new double[ub1];
             for (int Row = 0; Row < ub1; Row++)
             {
 
                 
-                    try { tempMatrix[Row] = 1.0 / Vect[Row]; }
-                    catch { tempMatrix[Row] = Double.PositiveInfinity; }
+                    try { tempVect[Row] = 1.0 / Vect[Row]; }
+                    catch { tempVect[Row] = Double.PositiveInfinity; }
                 
 
             }
-            return tempMatrix;
+            return tempVect;
 
         }
         public static Vector Reciprocal(Vector Vect)
