@@ -113,10 +113,7 @@ Public Class FloatingWindow
             s.FileName = Me.Text + " " + Me.TabControl1.Controls(Me.TabControl1.SelectedIndex).Text
 
             If s.ShowDialog = DialogResult.OK Then
-                Dim saveFileDialog1 As SaveFileDialog
-                saveFileDialog1 = New SaveFileDialog
-                saveFileDialog1 = s
-                Dim excelWriter As String = saveFileDialog1.FileName
+                Dim excelWriter As String = s.FileName
                 ' An existing file is removed first, so SaveAs does not stop at an overwrite
                 ' prompt.
                 If System.IO.File.Exists(excelWriter) Then

@@ -159,7 +159,6 @@ Public Class FormEditCrosshauling
 
         Dim iCounter As Integer = 0
         Dim jCounter As Integer = 0
-        Dim sR() As String = {vbCrLf, Chr(9), Chr(32)}
 
         Dim total As Integer = rows.Length
 
@@ -201,7 +200,6 @@ Public Class FormEditCrosshauling
 
         iCounter = 0
         jCounter = 0
-        sR = {vbCrLf, Chr(9), Chr(32)}
 
         total = rows.Length
 

@@ -68,7 +68,7 @@ Public Class FormEditFD
     End Sub
     Private Sub TextBox_keyPress(sender As Object, e As KeyPressEventArgs)
         'e.Handled suppresses the key entering in the TextBox; digits, ".", "-" and control keys such as Backspace get through
-        If Not IsNumeric(CType(e.KeyChar.ToString, Char)) And (CType(e.KeyChar.ToString, Char) <> ".") And e.KeyChar <> "-"c And Not Char.IsControl(e.KeyChar) Then e.Handled = True
+        If Not IsNumeric(e.KeyChar) And (e.KeyChar <> ".") And e.KeyChar <> "-"c And Not Char.IsControl(e.KeyChar) Then e.Handled = True
 
     End Sub
 

@@ -457,7 +457,6 @@ Public Class FormEditMake
         End If
 
         Dim ec As New Matrix(bdat.NTables.Make.NoRows, bdat.NTables.Make.NoCols)
-        Dim ect As Double = 0
         Dim nc As Double = 0
         Dim oc As Double = 0
         Dim f As Double = 0
@@ -521,7 +520,7 @@ Public Class FormEditMake
 
     Private Sub TextBox_keyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
         ' Only digits, '.', and control keys are accepted, so a minus sign cannot be typed.
-        If Not IsNumeric(CChar(CStr(e.KeyChar))) And CChar(CStr(e.KeyChar)) <> "." And Not Char.IsControl(e.KeyChar) Then
+        If Not IsNumeric(e.KeyChar) And e.KeyChar <> "." And Not Char.IsControl(e.KeyChar) Then
             e.Handled = True
         End If
 

@@ -180,9 +180,7 @@ Public Class FormEditState
     End Sub
 
     Private Sub dgv3_CellChange(sender As System.Object, e As DataGridViewCellEventArgs) Handles dgvnn.CellEndEdit
-        Dim xidx As Integer = e.ColumnIndex
         Dim yidx As Integer = e.RowIndex
-        Dim empl As Double = 0.0
         Dim ec As Double = 0.0
         Dim gos As Double = 0.0
         Dim ts As Double = 0.0
@@ -297,7 +295,6 @@ Public Class FormEditState
         Dim gos As Double = 0.0
         Dim ts As Double = 0.0
         Dim gdp As Double = 0.0
-        Dim comp_gdp As Double = 0.0
 
         Dim bad_row_count As Integer = 0
 

@@ -357,7 +357,6 @@ Public Class FormEditUse
         dgv.BeginEdit(True)
 
         Dim colidx As Integer = e.ColumnIndex
-        Dim rowidx As Integer = e.RowIndex
         ' A row header click reports column -1, which is no industry.
         If colidx < 0 Then Exit Sub
 
@@ -375,7 +374,6 @@ Public Class FormEditUse
     End Sub
     Private Sub dgv3_CellChange(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) _
     Handles dgvnn.CellEndEdit
-        Static Dim originalValue As Integer = 0
 
         Dim colIdx As Integer = e.ColumnIndex
         Dim rowIdx As Integer = e.RowIndex
@@ -517,7 +515,6 @@ Public Class FormEditUse
                                     Handles ProceedButton.Click
 
         Dim cj As Integer = headersListBox.SelectedIndex ' column job
-        Dim totalSum As Double = 0.0
 
         Dim m As New Matrix(bdat.Use.NoRows, bdat.Use.NoCols)
         Dim n As New Matrix(bdat.NTables.VA.NoRows, bdat.NTables.VA.NoCols)
@@ -616,7 +613,7 @@ Public Class FormEditUse
     Private Sub TextBox_keyPress(sender As Object, e As KeyPressEventArgs)
         ' Only digits, "." and control keys such as Backspace get through; every other character,
         ' including "-", is swallowed, so negative entries can't be typed.
-        If Not IsNumeric(CChar(e.KeyChar)) And CChar(e.KeyChar) <> ed_field And Not Char.IsControl(e.KeyChar) Then
+        If Not IsNumeric(e.KeyChar) And e.KeyChar <> ed_field And Not Char.IsControl(e.KeyChar) Then
             e.Handled = True
         End If
     End Sub

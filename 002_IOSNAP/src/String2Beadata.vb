@@ -29,7 +29,6 @@ Class String2Beadata
         Dim n_industries As Integer = -1
         Dim n_commodities As Integer = -1
         Dim n_industriesBase As Integer = -1
-        Dim datyear As String = ""
         Dim hdrfindem() As String, hdrindbase() As String, hdrindadjgov() As String, indbaseclass() As String,
             indadjgovclass() As String, hdrindfedstategov() As String, indfedstategovclass() As String,
             hdrindExpandedGov() As String, indExpandedGovclass() As String, hdrIndTotGov() As String,

@@ -147,7 +147,6 @@ Public Class dialogImpactEntryForm
         Dim rows() As String = pastedText.Replace(vbCrLf, vbLf).Split(New Char() {vbLf})
         Dim currentRow As Integer = 0
         Dim currentCol As Integer = 0
-        Dim delimiters As String() = {vbCrLf, vbTab, Space(1)}
         Dim rowCount As Integer = rows.Length
 
         For Each r As String In rows

@@ -109,7 +109,6 @@ Public Class frmAgg
     Private ClsAggs As List(Of clsAgg)
     Private ClsSects As List(Of clsSect)
     Private Sub LoadDataAfterAggLoad()
-        Dim CS As clsSect
         For i As Integer = 0 To hdrInd.Length - 1
             Dim gov As Boolean = False
             If i > hdrInd.Length - 1 - 4 Then gov = True

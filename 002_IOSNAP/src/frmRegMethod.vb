@@ -152,7 +152,6 @@ Public Class frmRegMethod
             ' region.
             If (rbStateSelection.Checked = True And isStateRegionCommitted = True) Then
                 Dim select_state As String
-                Dim flag As Boolean = False
 
                 'to clear all state selection checkboxes
                 regiondat = New StateData("Multistate Region", bdat.RegStateData.GetState("AL").nrec_base)
@@ -224,258 +223,207 @@ Public Class frmRegMethod
                 ' at most one branch matches. If none matches, regiondat stays the empty region
                 ' built above.
                 If (String.Compare(select_state_id, "AL") = 0) Then
-                    flag = True
                     frmMain.AL_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("AL"))
                 End If
 
                 If (String.Compare(select_state_id, "AK") = 0) Then
-                    flag = True
                     frmMain.AK_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("AK"))
                 End If
                 If (String.Compare(select_state_id, "AR") = 0) Then
-                    flag = True
                     frmMain.AR_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("AR"))
                 End If
                 If (String.Compare(select_state_id, "AZ") = 0) Then
-                    flag = True
                     frmMain.AZ_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("AZ"))
                 End If
                 If (String.Compare(select_state_id, "CA") = 0) Then
-                    flag = True
                     frmMain.CA_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("CA"))
                 End If
                 If (String.Compare(select_state_id, "CO") = 0) Then
-                    flag = True
                     frmMain.CO_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("CO"))
                 End If
                 If (String.Compare(select_state_id, "CT") = 0) Then
-                    flag = True
                     frmMain.CT_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("CT"))
                 End If
                 If (String.Compare(select_state_id, "DC") = 0) Then
-                    flag = True
                     frmMain.DC_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("DC"))
                 End If
                 If (String.Compare(select_state_id, "DE") = 0) Then
-                    flag = True
                     frmMain.DE_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("DE"))
                 End If
                 If (String.Compare(select_state_id, "FL") = 0) Then
-                    flag = True
                     frmMain.FL_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("FL"))
                 End If
                 If (String.Compare(select_state_id, "GA") = 0) Then
-                    flag = True
                     frmMain.GA_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("GA"))
                 End If
                 If (String.Compare(select_state_id, "IA") = 0) Then
-                    flag = True
                     frmMain.IA_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("IA"))
                 End If
                 If (String.Compare(select_state_id, "ID") = 0) Then
-                    flag = True
                     frmMain.ID_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("ID"))
                 End If
                 If (String.Compare(select_state_id, "IL") = 0) Then
-                    flag = True
                     frmMain.IL_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("IL"))
                 End If
                 If (String.Compare(select_state_id, "IN") = 0) Then
-                    flag = True
                     frmMain.IN_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("IN"))
                 End If
                 If (String.Compare(select_state_id, "KS") = 0) Then
-                    flag = True
                     frmMain.KS_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("KS"))
                 End If
                 If (String.Compare(select_state_id, "KY") = 0) Then
-                    flag = True
                     frmMain.KY_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("KY"))
                 End If
                 If (String.Compare(select_state_id, "LA") = 0) Then
-                    flag = True
                     frmMain.LA_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("LA"))
                 End If
                 If (String.Compare(select_state_id, "MA") = 0) Then
-                    flag = True
                     frmMain.MA_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("MA"))
                 End If
                 If (String.Compare(select_state_id, "ME") = 0) Then
-                    flag = True
                     frmMain.ME_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("ME"))
                 End If
                 If (String.Compare(select_state_id, "MI") = 0) Then
-                    flag = True
                     frmMain.MI_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("MI"))
                 End If
                 If (String.Compare(select_state_id, "MN") = 0) Then
-                    flag = True
                     frmMain.MN_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("MN"))
                 End If
                 If (String.Compare(select_state_id, "MD") = 0) Then
-                    flag = True
                     frmMain.MD_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("MD"))
                 End If
                 If (String.Compare(select_state_id, "MO") = 0) Then
-                    flag = True
                     frmMain.MO_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("MO"))
                 End If
                 If (String.Compare(select_state_id, "MS") = 0) Then
-                    flag = True
                     frmMain.MS_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("MS"))
                 End If
                 If (String.Compare(select_state_id, "MT") = 0) Then
-                    flag = True
                     frmMain.MT_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("MT"))
                 End If
                 If (String.Compare(select_state_id, "NE") = 0) Then
-                    flag = True
                     frmMain.NE_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("NE"))
                 End If
                 If (String.Compare(select_state_id, "ND") = 0) Then
-                    flag = True
                     frmMain.ND_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("ND"))
                 End If
                 If (String.Compare(select_state_id, "NC") = 0) Then
-                    flag = True
                     frmMain.NC_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("NC"))
                 End If
                 If (String.Compare(select_state_id, "NH") = 0) Then
-                    flag = True
                     frmMain.NH_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("NH"))
                 End If
                 If (String.Compare(select_state_id, "NJ") = 0) Then
-                    flag = True
                     frmMain.NJ_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("NJ"))
                 End If
                 If (String.Compare(select_state_id, "NM") = 0) Then
-                    flag = True
                     frmMain.NM_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("NM"))
                 End If
                 If (String.Compare(select_state_id, "NY") = 0) Then
-                    flag = True
                     frmMain.NY_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("NY"))
                 End If
                 If (String.Compare(select_state_id, "NV") = 0) Then
-                    flag = True
                     frmMain.NV_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("NV"))
                 End If
                 If (String.Compare(select_state_id, "HI") = 0) Then
-                    flag = True
                     frmMain.HI_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("HI"))
                 End If
                 If (String.Compare(select_state_id, "OH") = 0) Then
-                    flag = True
                     frmMain.OH_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("OH"))
                 End If
                 If (String.Compare(select_state_id, "OK") = 0) Then
-                    flag = True
                     frmMain.OK_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("OK"))
                 End If
                 If (String.Compare(select_state_id, "OR") = 0) Then
-                    flag = True
                     frmMain.OR_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("OR"))
                 End If
                 If (String.Compare(select_state_id, "PA") = 0) Then
-                    flag = True
                     frmMain.PA_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("PA"))
                 End If
                 If (String.Compare(select_state_id, "RI") = 0) Then
-                    flag = True
                     frmMain.RI_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("RI"))
                 End If
                 If (String.Compare(select_state_id, "SC") = 0) Then
-                    flag = True
                     frmMain.SC_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("SC"))
                 End If
                 If (String.Compare(select_state_id, "SD") = 0) Then
-                    flag = True
                     frmMain.SD_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("SD"))
                 End If
                 If (String.Compare(select_state_id, "TN") = 0) Then
-                    flag = True
                     frmMain.TN_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("TN"))
                 End If
                 If (String.Compare(select_state_id, "TX") = 0) Then
-                    flag = True
                     frmMain.TX_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("TX"))
                 End If
                 If (String.Compare(select_state_id, "UT") = 0) Then
-                    flag = True
                     frmMain.UT_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("UT"))
                 End If
                 If (String.Compare(select_state_id, "VA") = 0) Then
-                    flag = True
                     frmMain.VA_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("VA"))
                 End If
                 If (String.Compare(select_state_id, "VT") = 0) Then
-                    flag = True
                     frmMain.VT_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("VT"))
                 End If
                 If (String.Compare(select_state_id, "WA") = 0) Then
-                    flag = True
                     frmMain.WA_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("WA"))
                 End If
                 If (String.Compare(select_state_id, "WI") = 0) Then
-                    flag = True
                     frmMain.WI_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("WI"))
                 End If
                 If (String.Compare(select_state_id, "WV") = 0) Then
-                    flag = True
                     frmMain.WV_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("WV"))
                 End If
                 If (String.Compare(select_state_id, "WY") = 0) Then
-                    flag = True
                     frmMain.WY_cboxChecked = True
                     regiondat.addState(bdat.RegStateData.GetState("WY"))
                 End If
@@ -859,9 +807,6 @@ Public Class frmRegMethod
         Dim stateNames As StateCodeNames
         stateNames = New StateCodeNames
 
-        Dim xfactor As Double = 1000000
-        Dim k As Integer
-        Dim value As Double
 
         'get the selected state ID
         selStateFullName = comboBoxStateSelection.SelectedItem
