@@ -80,7 +80,7 @@ Public Class FormEditFD
 
     End Sub
 
-    Private Sub dgv3_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvnn.CellClick
+    Private Sub dgvnn_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvnn.CellClick
         ' after click
 
         Dim d As DataGridView = sender
@@ -88,7 +88,7 @@ Public Class FormEditFD
         d.BeginEdit(True)
     End Sub
 
-    Private Sub dgv3_CellChange(sender As Object, e As DataGridViewCellEventArgs) Handles dgvnn.CellEndEdit
+    Private Sub dgvnn_CellChange(sender As Object, e As DataGridViewCellEventArgs) Handles dgvnn.CellEndEdit
 
         Static ctr As Integer = 0
         Dim j As Integer
@@ -121,7 +121,7 @@ Public Class FormEditFD
     End Sub
 
 
-    Private Sub dgv3_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles dgvnn.CellValueChanged
+    Private Sub dgvnn_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles dgvnn.CellValueChanged
 
     End Sub
 

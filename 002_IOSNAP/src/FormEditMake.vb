@@ -191,7 +191,7 @@ Public Class FormEditMake
 
     End Function
 
-    Private Sub ListBoxRegions_SelectedIndexChanged(sender As Object, e As EventArgs) Handles headersListBox.SelectedIndexChanged
+    Private Sub headersListBox_SelectedIndexChanged(sender As Object, e As EventArgs) Handles headersListBox.SelectedIndexChanged
         ' The first call comes from the constructor's SelectedIndex = 0, before Form_Load has
         ' built any grid rows. Skipping it keeps updateDisp from indexing rows that do not exist
         ' yet.
@@ -303,7 +303,7 @@ Public Class FormEditMake
 
     End Sub
 
-    Private Sub dgv3_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvnn.CellClick
+    Private Sub dgvnn_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvnn.CellClick
 
         Dim dgv As DataGridView = CType(sender, DataGridView)
 
@@ -327,7 +327,7 @@ Public Class FormEditMake
 
     End Sub
 
-    Private Sub dgv3_CellChange(sender As Object, e As DataGridViewCellEventArgs) Handles dgvnn.CellEndEdit
+    Private Sub dgvnn_CellChange(sender As Object, e As DataGridViewCellEventArgs) Handles dgvnn.CellEndEdit
         Static Dim x As Integer = 0
 
         Dim x2 As Integer = e.ColumnIndex
@@ -374,7 +374,7 @@ Public Class FormEditMake
 
     End Sub
 
-    Private Sub dgv3_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles dgvnn.CellValueChanged
+    Private Sub dgvnn_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles dgvnn.CellValueChanged
 
     End Sub
 

@@ -152,7 +152,7 @@ Public Class FormEditState
         shs = 1
         freezeDisp(True)
     End Sub
-    Private Sub ListBoxRegions_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles headersListBox.SelectedIndexChanged
+    Private Sub headersListBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles headersListBox.SelectedIndexChanged
         ' Skips the first change, which the constructor causes with SelectedIndex = 0;
         ' UpdateDispRow would fail there because the grid has no current cell until Form_Load has
         ' run.
@@ -169,7 +169,7 @@ Public Class FormEditState
     Private Sub freezeDisp(ByVal dispstate As Boolean)
     End Sub
 
-    Private Sub dgv3_CellClick(sender As System.Object, e As DataGridViewCellEventArgs) Handles dgvnn.CellClick
+    Private Sub dgvnn_CellClick(sender As System.Object, e As DataGridViewCellEventArgs) Handles dgvnn.CellClick
         Dim dgv As DataGridView
         dgv = CType(sender, DataGridView)
         dgv.BeginEdit(True)
@@ -179,7 +179,7 @@ Public Class FormEditState
         End If
     End Sub
 
-    Private Sub dgv3_CellChange(sender As System.Object, e As DataGridViewCellEventArgs) Handles dgvnn.CellEndEdit
+    Private Sub dgvnn_CellChange(sender As System.Object, e As DataGridViewCellEventArgs) Handles dgvnn.CellEndEdit
         Dim yidx As Integer = e.RowIndex
         Dim ec As Double = 0.0
         Dim gos As Double = 0.0
@@ -205,7 +205,7 @@ Public Class FormEditState
         End If
     End Sub
 
-    Private Sub dgv3_CellValueChanged(sender As System.Object, e As DataGridViewCellEventArgs) Handles dgvnn.CellValueChanged
+    Private Sub dgvnn_CellValueChanged(sender As System.Object, e As DataGridViewCellEventArgs) Handles dgvnn.CellValueChanged
     End Sub
 
     Private Sub UpdateDispRow(ByVal idx As Integer)

@@ -213,7 +213,7 @@ Public Class FormEditUse
         Return sum
     End Function
 
-    Private Sub ListBoxRegions_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles headersListBox.SelectedIndexChanged
+    Private Sub headersListBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles headersListBox.SelectedIndexChanged
         '' Bug:  get SelectedIndexChanged event to fire twice.
         Static Dim cnt As Object = 0
 
@@ -351,7 +351,7 @@ Public Class FormEditUse
         glob_status = 1
     End Sub
 
-    Private Sub dgv3_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) _
+    Private Sub dgvnn_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) _
             Handles dgvnn.CellClick
         Dim dgv As DataGridView = DirectCast(sender, DataGridView)
         dgv.BeginEdit(True)
@@ -372,7 +372,7 @@ Public Class FormEditUse
         End If
 
     End Sub
-    Private Sub dgv3_CellChange(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) _
+    Private Sub dgvnn_CellChange(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) _
     Handles dgvnn.CellEndEdit
 
         Dim colIdx As Integer = e.ColumnIndex
@@ -423,7 +423,7 @@ Public Class FormEditUse
         End If
 
     End Sub
-    Private Sub dgv3_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) _
+    Private Sub dgvnn_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) _
         Handles dgvnn.CellValueChanged
     End Sub
     Private Sub freezeDisp(ByVal dispstate As Boolean)
@@ -448,7 +448,7 @@ Public Class FormEditUse
             headersListBox.SelectedIndex = idx
         End If
 
-        '' Return dgv3's value to original table properties counterpart
+        '' Return dgvnn's value to original table properties counterpart
         '' Then fill in values for the dgvnn
         For irow As Integer = 0 To bdat.hdrComm.Length - 1
             Dim row As New DataGridViewRow
@@ -478,7 +478,7 @@ Public Class FormEditUse
         Dim rows As Integer = dgvnn.Rows.Count
         Dim a As New Vector(rows)
         Dim cx As Integer = headersListBox.SelectedIndex
-        ' Columns past Use.NoCols leave out the VA rows, as in dgv3_CellChange.
+        ' Columns past Use.NoCols leave out the VA rows, as in dgvnn_CellChange.
         If cx >= bdat.Use.NoCols Then
             rows = rows - bdat.NTables.VA.NoRows
         End If

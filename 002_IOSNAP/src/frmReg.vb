@@ -177,7 +177,7 @@ Public Class frmReg
         h -= dgvComm.Rows(row).Cells("X").Value
         h -= dgvComm.Rows(row).Cells("PCE").Value
 
-        dgvComm.Rows(row).Cells("OFD").Value = System.Math.Round(h, 7)
+        dgvComm.Rows(row).Cells("OFD").Value = System.Math.Round(h, frmRegMethod.DIGITS)
 
         AddHandler dgvComm.CellValueChanged, AddressOf dgvComm_CellValueChanged
     End Sub

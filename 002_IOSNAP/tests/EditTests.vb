@@ -19,7 +19,7 @@ Public Class EditTests
     ''' raises no such event).
     ''' </summary>
     Private Shared Sub HeaderClick(ByVal f As Form, ByVal grid As DataGridView, ByVal col As Integer, ByVal row As Integer)
-        f.GetType.GetMethod("dgv3_CellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {grid, New DataGridViewCellEventArgs(col, row)})
+        f.GetType.GetMethod("dgvnn_CellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {grid, New DataGridViewCellEventArgs(col, row)})
     End Sub
 
     ''' <summary>
