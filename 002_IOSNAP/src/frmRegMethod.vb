@@ -807,7 +807,6 @@ Public Class frmRegMethod
         Dim stateNames As StateCodeNames
         stateNames = New StateCodeNames
 
-
         'get the selected state ID
         selStateFullName = comboBoxStateSelection.SelectedItem
 
